@@ -1,0 +1,4 @@
+Partial Class FrmConfiguration
+    Inherits System.Windows.Forms.Form
+
+End Class
