@@ -1011,13 +1011,13 @@ Public Class Callback
             qbDataExtAdd.OwnerID.SetValue(STR_GUID)
             qbDataExtAdd.DataExtName.SetValue(STR_DATAEXT_ROOT_OF_TURBOFOLDER)
             qbDataExtAdd.DataExtValue.SetValue(STR_DATAEXT_ROOT_OF_TURBOFOLDER_EMPTY)
-            qbDataExtAdd.ORListTxnWithMacro.OtherDataExtType.SetValue(ENOtherDataExtType.ortCompany)
+            qbDataExtAdd.ORListTxnWithMacro.OtherDataExtType.SetValue(ENOtherDataExtType.odetCompany)
 
             qbDataExtAdd = objMsgSetRequest.AppendDataExtAddRq()
             qbDataExtAdd.OwnerID.SetValue(STR_GUID)
             qbDataExtAdd.DataExtName.SetValue(STR_DATAEXT_TURBOFOLDER_HISTORY_FLAG)
             qbDataExtAdd.DataExtValue.SetValue(Boolean.FalseString)
-            qbDataExtAdd.ORListTxnWithMacro.OtherDataExtType.SetValue(ENOtherDataExtType.ortCompany)
+            qbDataExtAdd.ORListTxnWithMacro.OtherDataExtType.SetValue(ENOtherDataExtType.odetCompany)
 
             Dim objQBMsgSetResponse As IMsgSetResponse = objQBSessionManager.DoRequests(objMsgSetRequest)
 
@@ -1067,19 +1067,19 @@ Public Class Callback
             qbDataExtAdd.OwnerID.SetValue(STR_GUID)
             qbDataExtAdd.DataExtName.SetValue(STR_DATAEXT_COMAPNY_FILE_FLAG)
             qbDataExtAdd.DataExtValue.SetValue(STR_DATAEXT_COMAPNY_FILE_DEFINED_FOR_3_6)
-            qbDataExtAdd.ORListTxnWithMacro.OtherDataExtType.SetValue(ENOtherDataExtType.ortCompany)
+            qbDataExtAdd.ORListTxnWithMacro.OtherDataExtType.SetValue(ENOtherDataExtType.odetCompany)
 
             qbDataExtAdd = objMsgSetRequest.AppendDataExtAddRq()
             qbDataExtAdd.OwnerID.SetValue(STR_GUID)
             qbDataExtAdd.DataExtName.SetValue(STR_DATAEXT_ROOT_OF_TURBOFOLDER)
             qbDataExtAdd.DataExtValue.SetValue(STR_DATAEXT_ROOT_OF_TURBOFOLDER_EMPTY)
-            qbDataExtAdd.ORListTxnWithMacro.OtherDataExtType.SetValue(ENOtherDataExtType.ortCompany)
+            qbDataExtAdd.ORListTxnWithMacro.OtherDataExtType.SetValue(ENOtherDataExtType.odetCompany)
 
             qbDataExtAdd = objMsgSetRequest.AppendDataExtAddRq()
             qbDataExtAdd.OwnerID.SetValue(STR_GUID)
             qbDataExtAdd.DataExtName.SetValue(STR_DATAEXT_TURBOFOLDER_HISTORY_FLAG)
             qbDataExtAdd.DataExtValue.SetValue(Boolean.FalseString)
-            qbDataExtAdd.ORListTxnWithMacro.OtherDataExtType.SetValue(ENOtherDataExtType.ortCompany)
+            qbDataExtAdd.ORListTxnWithMacro.OtherDataExtType.SetValue(ENOtherDataExtType.odetCompany)
 
             Dim objQBMsgSetResponse As IMsgSetResponse = objQBSessionManager.DoRequests(objMsgSetRequest)
 
@@ -1136,7 +1136,7 @@ Public Class Callback
             qbDataExtMod.DataExtValue.SetValue(STR_DATAEXT_COMAPNY_FILE_DEFINED_FOR_3_6)
             ' A modify request addresses the company through ORListTxn, where the add requests use
             ' ORListTxnWithMacro.
-            qbDataExtMod.ORListTxn.OtherDataExtType.SetValue(ENOtherDataExtType.ortCompany)
+            qbDataExtMod.ORListTxn.OtherDataExtType.SetValue(ENOtherDataExtType.odetCompany)
 
             Dim objQBMsgSetResponse As IMsgSetResponse = objQBSessionManager.DoRequests(objMsgSetRequest)
             Dim objResponse1 As IResponse = objQBMsgSetResponse.ResponseList.GetAt(0)

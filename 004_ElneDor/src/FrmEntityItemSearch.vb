@@ -435,7 +435,7 @@ Friend Class FrmEntityItemSearch
                             '----------------------------------------
                             If Not ItemSubtotalRet.ItemDesc Is Nothing Then strEntityDesc = ItemSubtotalRet.ItemDesc.GetValue()
                             '----------------------------------------
-                        ElseIf ORItemRetListElement.ortype = ENORItemRet.orirUnset Then
+                        ElseIf ORItemRetListElement.ortype = ENORItemRet.orirNone Then
                             'Skip
                         End If
                         '----------------------------------------

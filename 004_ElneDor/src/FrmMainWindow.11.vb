@@ -9,7 +9,7 @@ Partial Friend Class FrmMainWindow
 
 #Region "File Windows"
     ' Retrieve the handle to a file's icon.
-    Private Structure SHFILEINFO
+    Friend Structure SHFILEINFO
         Dim hIcon As IntPtr ' : the handle to the icon that represents the file
         Dim iIcon As Integer ' : the index of the icon image within the system image list
         Dim dwAttributes As Integer

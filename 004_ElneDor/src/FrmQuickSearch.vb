@@ -933,55 +933,55 @@ Public Class FrmQuickSearch
                         ' be unwrapped by ortype before ReadLinkedFiles can read them. An item
                         ' kind added later needs its own branch here, or its links are not
                         ' read.
-                        If qbItemRet.ortype = ENORItemRet.ortItemDiscountRet Then
+                        If qbItemRet.ortype = ENORItemRet.orirItemDiscountRet Then
                             Dim qbItemDiscountRet As IItemDiscountRet
                             qbItemDiscountRet = qbItemRet.ItemDiscountRet
                             qbDataExtRetList = qbItemDiscountRet.DataExtRetList
-                        ElseIf qbItemRet.ortype = ENORItemRet.ortItemFixedAssetRet Then
+                        ElseIf qbItemRet.ortype = ENORItemRet.orirItemFixedAssetRet Then
                             Dim qbItemFixedAssetRet As IItemFixedAssetRet
                             qbItemFixedAssetRet = qbItemRet.ItemFixedAssetRet
                             qbDataExtRetList = qbItemFixedAssetRet.DataExtRetList
-                        ElseIf qbItemRet.ortype = ENORItemRet.ortItemGroupRet Then
+                        ElseIf qbItemRet.ortype = ENORItemRet.orirItemGroupRet Then
                             Dim qbItemGroupRet As IItemGroupRet
                             qbItemGroupRet = qbItemRet.ItemGroupRet
                             qbDataExtRetList = qbItemGroupRet.DataExtRetList
-                        ElseIf qbItemRet.ortype = ENORItemRet.ortItemInventoryAssemblyRet Then
+                        ElseIf qbItemRet.ortype = ENORItemRet.orirItemInventoryAssemblyRet Then
                             Dim qbItemInventoryAssemblyRet As IItemInventoryAssemblyRet
                             qbItemInventoryAssemblyRet = qbItemRet.ItemInventoryAssemblyRet
                             qbDataExtRetList = qbItemInventoryAssemblyRet.DataExtRetList
-                        ElseIf qbItemRet.ortype = ENORItemRet.ortItemInventoryRet Then
+                        ElseIf qbItemRet.ortype = ENORItemRet.orirItemInventoryRet Then
                             Dim qbItemInventoryRet As IItemInventoryRet
                             qbItemInventoryRet = qbItemRet.ItemInventoryRet
                             qbDataExtRetList = qbItemInventoryRet.DataExtRetList
-                        ElseIf qbItemRet.ortype = ENORItemRet.ortItemNonInventoryRet Then
+                        ElseIf qbItemRet.ortype = ENORItemRet.orirItemNonInventoryRet Then
                             Dim qbItemNonInventoryRet As IItemNonInventoryRet
                             qbItemNonInventoryRet = qbItemRet.ItemNonInventoryRet
                             qbDataExtRetList = qbItemNonInventoryRet.DataExtRetList
-                        ElseIf qbItemRet.ortype = ENORItemRet.ortItemOtherChargeRet Then
+                        ElseIf qbItemRet.ortype = ENORItemRet.orirItemOtherChargeRet Then
                             Dim qbItemOtherChargeRet As IItemOtherChargeRet
                             qbItemOtherChargeRet = qbItemRet.ItemOtherChargeRet
                             qbDataExtRetList = qbItemOtherChargeRet.DataExtRetList
-                        ElseIf qbItemRet.ortype = ENORItemRet.ortItemPaymentRet Then
+                        ElseIf qbItemRet.ortype = ENORItemRet.orirItemPaymentRet Then
                             Dim qbItemPaymentRet As IItemPaymentRet
                             qbItemPaymentRet = qbItemRet.ItemPaymentRet
                             qbDataExtRetList = qbItemPaymentRet.DataExtRetList
-                        ElseIf qbItemRet.ortype = ENORItemRet.ortItemSalesTaxGroupRet Then
+                        ElseIf qbItemRet.ortype = ENORItemRet.orirItemSalesTaxGroupRet Then
                             Dim qbItemSalesTaxGroupRet As IItemSalesTaxGroupRet
                             qbItemSalesTaxGroupRet = qbItemRet.ItemSalesTaxGroupRet
                             qbDataExtRetList = qbItemSalesTaxGroupRet.DataExtRetList
-                        ElseIf qbItemRet.ortype = ENORItemRet.ortItemSalesTaxRet Then
+                        ElseIf qbItemRet.ortype = ENORItemRet.orirItemSalesTaxRet Then
                             Dim qbItemSalesTaxRet As IItemSalesTaxRet
                             qbItemSalesTaxRet = qbItemRet.ItemSalesTaxRet
                             qbDataExtRetList = qbItemSalesTaxRet.DataExtRetList
-                        ElseIf qbItemRet.ortype = ENORItemRet.ortItemServiceRet Then
+                        ElseIf qbItemRet.ortype = ENORItemRet.orirItemServiceRet Then
                             Dim qbItemServiceRet As IItemServiceRet
                             qbItemServiceRet = qbItemRet.ItemServiceRet
                             qbDataExtRetList = qbItemServiceRet.DataExtRetList
-                        ElseIf qbItemRet.ortype = ENORItemRet.ortItemSubtotalRet Then
+                        ElseIf qbItemRet.ortype = ENORItemRet.orirItemSubtotalRet Then
                             Dim qbItemSubtotalRet As IItemSubtotalRet
                             qbItemSubtotalRet = qbItemRet.ItemSubtotalRet
                             qbDataExtRetList = qbItemSubtotalRet.DataExtRetList
-                        ElseIf qbItemRet.ortype = ENORItemRet.ortNone Then
+                        ElseIf qbItemRet.ortype = ENORItemRet.orirNone Then
                         End If
                         Me.ReadLinkedFiles(qbDataExtRetList, _
                                             qbItemAndLinks.GetListOfLinkedFiles)

@@ -1640,14 +1640,14 @@ Friend Class FrmSLBase
             objDataExtMod.DataExtValue.SetValue(objGeminiConfig.RootOfTurboFolder)
             ' odtCompany stores the value on the company rather than on a record, so every user of
             ' the company file reads the same value.
-            objDataExtMod.ORListTxn.OtherDataExtType.SetValue(QBFC5Lib.ENOtherDataExtType.odtCompany)
+            objDataExtMod.ORListTxn.OtherDataExtType.SetValue(QBFC5Lib.ENOtherDataExtType.odetCompany)
 
             objDataExtMod = msgSetReq.AppendDataExtModRq()
             objDataExtMod.OwnerID.SetValue(STR_GUID)
             objDataExtMod.DataExtName.SetValue("TurboFolderHistory")
             ' TurboFolderHistory is always written as True; this method never clears it.
             objDataExtMod.DataExtValue.SetValue(Boolean.TrueString)
-            objDataExtMod.ORListTxn.OtherDataExtType.SetValue(QBFC5Lib.ENOtherDataExtType.odtCompany)
+            objDataExtMod.ORListTxn.OtherDataExtType.SetValue(QBFC5Lib.ENOtherDataExtType.odetCompany)
 
             respMsgSet = objSessionManagerWrite.DoRequests(msgSetReq)
             respUserData = respMsgSet.ResponseList.GetAt(0)

@@ -2584,7 +2584,7 @@ Partial Public Class FrmTurboFolderViewer
                                                 ' ortype says which member of the line is set.
                                                 ' JournalCreditLine is read only for credit lines,
                                                 ' and debit lines are skipped.
-                                                If objresult.ORJournalLineList.GetAt(j).ortype = ENORJournalLine.orjltJournalCreditLine Then
+                                                If objresult.ORJournalLineList.GetAt(j).ortype = ENORJournalLine.orjlJournalCreditLine Then
                                                     decCreditSum += objresult.ORJournalLineList.GetAt(j).JournalCreditLine.Amount.GetValue
                                                 End If
                                             Next

@@ -385,7 +385,7 @@ Partial Public Class FrmTurboFolderViewer
           '> Read the Icon out of the specified file
           '  Notice that the SHFILEINFO structure is initialized first and
           '  passed into SHGetFileInfo() as a reference parameter.
-          Dim objShTFVFileInfo As New SHFILEINFO
+          Dim objShTFVFileInfo As New FrmMainWindow.SHFILEINFO
           With objShTFVFileInfo
             '.szDisplayName holds the file name - just initialize 
             .szDisplayName = New String(CChar(vbNullChar), 260)

@@ -20,7 +20,7 @@ Partial Public Class FrmTurboFolderViewer
     ''' cbFileInfo should be Marshal.SizeOf of that structure. An icon handle returned through psfi
     ''' belongs to the caller and must be released with DestroyIcon.
     ''' </summary>
-    Private Declare Ansi Function SHGetFileInfo Lib "shell32.dll" (ByVal pszPath As String, ByVal dwFileAttributes As Integer, ByRef psfi As SHFILEINFO, ByVal cbFileInfo As Integer, ByVal uFlags As Integer) As IntPtr
+    Private Declare Ansi Function SHGetFileInfo Lib "shell32.dll" (ByVal pszPath As String, ByVal dwFileAttributes As Integer, ByRef psfi As FrmMainWindow.SHFILEINFO, ByVal cbFileInfo As Integer, ByVal uFlags As Integer) As IntPtr
 
 #Region "Variables"
     'Variable to hold the Column Sorter

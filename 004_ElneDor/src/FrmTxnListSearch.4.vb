@@ -226,7 +226,7 @@ Partial Friend Class FrmTxnListSearch
 					ElseIf itemRet.orType = QBFC5Lib.ENORItemRet.orirItemSubtotalRet Then 
 						itemSubtotRet = itemRet.ItemSubtotalRet
 						dataExtRetList = itemSubtotRet.DataExtRetList
-					ElseIf itemRet.orType = QBFC5Lib.ENORItemRet.orirNil Then
+					ElseIf itemRet.orType = QBFC5Lib.ENORItemRet.orirNone Then
 					End If
 					
 					ReadLinkedFiles(dataExtRetList, qbRecordAndList.GetListOfLinkedFiles)
