@@ -20,7 +20,7 @@ Partial Friend Class FrmAbout
         Me.lbl_GeminiVersion.Text = "SourceLink® Version: " & Me.ProductVersion.ToString
         Me.lbl_QuickBooksVersion.Text = Callback.strQuickBooksInfo
         ' Server installs hide the System ID; every other version shows the machine ID.
-        If Callback.enmSourceLinkVersion = Callback.SourceLinkVersion.Server_Dallenor Then
+        If Callback.enmSourceLinkVersion = Callback.SourceLinkVersion.Server_Personable Then
             Me.lbl_SystemID.Enabled = False
             Me.lbl_SystemID.Visible = False
         Else

@@ -470,7 +470,7 @@ Partial Friend Class FrmMainWindow
 
             If m_pathList.Count > 0 Then
                 Dim objMultiFilePrint As New MultiFilePrint(m_pathList)
-                objMultiFilePrint.PrintSummaryAndAllDocuments(True, True)
+                objMultiFilePrint.[do](True, True)
 
             End If
 

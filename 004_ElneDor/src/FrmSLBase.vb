@@ -1239,7 +1239,7 @@ Friend Class FrmSLBase
             Dim strConfigContent() As String
             If FileManager.FileExist(strConfigFilePath) Then
                 Dim strTemp As String = ""
-                Encryption.DecryptFile(strConfigFilePath, strTemp, "ENCRYPTION_KEY_PLACEHOLDER")
+                Encryption.DecryptFile(strConfigFilePath, strTemp, Callback.STR_SKEY)
                 ' Split returns at least one element, so the Length = 1 branch below also covers a
                 ' file that decrypts to nothing.
                 strConfigContent = strTemp.Split("|")
@@ -1566,7 +1566,7 @@ Friend Class FrmSLBase
 
             strConfigFilePath = Callback.strNewMyNotePath & GetConfigFileName()
 
-            Call Encryption.EncryptFile(strConfigInfo, strConfigFilePath, "ENCRYPTION_KEY_PLACEHOLDER")
+            Call Encryption.EncryptFile(strConfigInfo, strConfigFilePath, Callback.STR_SKEY)
 
             Return True
         Catch ex As Exception
@@ -2329,7 +2329,7 @@ Friend Class FrmSLBase
             Dim strTo As String
 
             strContent = ""
-            Encryption.DecryptFile(strTemp, strContent, "ENCRYPTION_KEY_PLACEHOLDER")
+            Encryption.DecryptFile(strTemp, strContent, Callback.STR_SKEY)
             ' Items are separated by '*'. Empty items are skipped, parsing stops at an item equal
             ' to EOF, and items that do not start with CDTN: are ignored.
             strItems = strContent.Split("*")
@@ -2376,7 +2376,7 @@ Friend Class FrmSLBase
             ' This placeholder contains no CDTN: item, so reading it back yields no conditions.
             strTemp1 = strTemp1 & "0" & vbCrLf
             strTemp1 = strTemp1 & STR_FPMC_EOF & vbCrLf
-            Call Encryption.EncryptFile(strTemp1, strTemp, "ENCRYPTION_KEY_PLACEHOLDER")
+            Call Encryption.EncryptFile(strTemp1, strTemp, Callback.STR_SKEY)
         End If
     End Sub
 
@@ -2396,7 +2396,7 @@ Friend Class FrmSLBase
 
         strContent = strContent & STR_FPMC_EOF & vbCrLf
 
-        Call Encryption.EncryptFile(strContent, strTemp, "ENCRYPTION_KEY_PLACEHOLDER")
+        Call Encryption.EncryptFile(strContent, strTemp, Callback.STR_SKEY)
     End Sub
 
     ''' <summary>
@@ -2999,7 +2999,7 @@ Friend Class FrmSLBase
         Try
             If FileManager.FileExist(Callback.strLicenseFileLocation & Callback.strLicenseFileName) Then
                 Dim strContent As String = ""
-                Encryption.DecryptFile(Callback.strLicenseFileLocation & Callback.strLicenseFileName, strContent, "ENCRYPTION_KEY_PLACEHOLDER")
+                Encryption.DecryptFile(Callback.strLicenseFileLocation & Callback.strLicenseFileName, strContent, Callback.STR_SKEY)
 
                 Dim strTempArray() As String = strContent.Split("|")
                 If strTempArray.Length() > 1 Then
@@ -3084,7 +3084,7 @@ Friend Class FrmSLBase
                 ' with no known type, and therefore no valid users.
                 strContent = strContent & GeminiConfig.ServerVersionType._Unknown_.ToString() & "|"
             End If
-            Call Encryption.EncryptFile(strContent, Callback.strLicenseFileLocation & Callback.strLicenseFileName, "ENCRYPTION_KEY_PLACEHOLDER")
+            Call Encryption.EncryptFile(strContent, Callback.strLicenseFileLocation & Callback.strLicenseFileName, Callback.STR_SKEY)
         End If
     End Sub
 #End Region

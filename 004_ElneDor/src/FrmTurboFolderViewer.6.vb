@@ -310,7 +310,7 @@ Partial Public Class FrmTurboFolderViewer
             Dim strBuffer As String = ""
             strBuffer = strBuffer & "This record is not found in QuickBooks." & vbCrLf
             strBuffer = strBuffer & "Please check if this record has been deleted in QuickBooks."
-            Show3170ErrorNoticeWindow(strBuffer)
+            QBWorkHelper.Show31070ErrorWindow(strBuffer)
 
         ElseIf intErrorCode = 3170 Then
             Dim strBuffer As String = ""
@@ -318,21 +318,21 @@ Partial Public Class FrmTurboFolderViewer
             strBuffer = strBuffer & vbCrLf
             strBuffer = strBuffer & "One of possible reasons is because the Tax Field is left blank." & vbCrLf
             strBuffer = strBuffer & "Please select appropriate Sales Tax item in the Tax field." & vbCrLf
-            Show3170ErrorNoticeWindow(strBuffer)
+            QBWorkHelper.Show31070ErrorWindow(strBuffer)
 
         ElseIf intErrorCode = 3175 Then
             Dim strBuffer As String = ""
             strBuffer = strBuffer & "The record has been modified in QuickBooks." & vbCrLf
             strBuffer = strBuffer & vbCrLf
             strBuffer = strBuffer & "Please save, close, or re-open the record in QuickBooks, before saving the changes in SourceLink." & vbCrLf
-            Show3170ErrorNoticeWindow(strBuffer)
+            QBWorkHelper.Show31070ErrorWindow(strBuffer)
 
         ElseIf intErrorCode = 3260 Then
             Dim strBuffer As String = ""
             strBuffer = strBuffer & "Insufficient permission to access this record in QuickBooks." & vbCrLf
             strBuffer = strBuffer & vbCrLf
             strBuffer = strBuffer & "Please contact your QuickBooks admin to verify the permission setting of the current user." & vbCrLf
-            Show3170ErrorNoticeWindow(strBuffer)
+            QBWorkHelper.Show31070ErrorWindow(strBuffer)
 
         Else
 
@@ -341,7 +341,7 @@ Partial Public Class FrmTurboFolderViewer
             strBuffer = strBuffer & "Unable to read data from QuickBooks (" & intErrorCode.ToString & ")" & vbCrLf
             strBuffer = strBuffer & vbCrLf
             strBuffer = strBuffer & "Please contact Fabrikam Tech Support." & vbCrLf
-            Show3170ErrorNoticeWindow(strBuffer)
+            QBWorkHelper.Show31070ErrorWindow(strBuffer)
         End If
     End Sub
 

@@ -114,4 +114,45 @@ Partial Public Class FrmTurboFolderViewer
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
+#Region "QuickBooks Connection"
+    ''' <summary>
+    ''' Opens the one connection the viewer keeps while it is shown; each read begins and ends its
+    ''' own session on it. Closing clears the field again.
+    ''' </summary>
+    Private Sub OpenQBFCConnection()
+        qbSessionManager = New QBFC5Lib.QBSessionManager
+        qbSessionManager.OpenConnection("", STR_APP_NAME)
+        bolConnectionOpen = True
+    End Sub
+
+    Private Sub CloseQBFCConnection()
+        If bolConnectionOpen Then
+            qbSessionManager.CloseConnection()
+            bolConnectionOpen = False
+        End If
+        qbSessionManager = Nothing
+    End Sub
+#End Region
+
+#Region "Notice Windows"
+    Private Sub ShowNoticeWindow(ByVal strMessage As String, _
+                             ByVal LabelAlignment As Drawing.ContentAlignment)
+        Dim objNotice As FrmNotice = New FrmNotice
+
+        objNotice.Text = "Warning"
+        objNotice.TopMost = True
+        objNotice.FormBorderStyle = FormBorderStyle.FixedDialog
+        objNotice.StartPosition = FormStartPosition.CenterScreen
+
+        objNotice.Label.Text = strMessage
+        objNotice.Label.TextAlign = LabelAlignment
+
+        objNotice.ShowInTaskbar = False
+        objNotice.MinimizeBox = False
+        objNotice.MaximizeBox = False
+
+        objNotice.ShowDialog(Me)
+    End Sub
+#End Region
+
 End Class

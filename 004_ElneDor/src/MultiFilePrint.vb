@@ -145,6 +145,24 @@ Partial Public Class MultiFilePrint
 
     End Sub
 
+    Private Sub PrintExcel(ByVal filename As String)
+        Try
+            ' Spreadsheets go to the shell "print" verb, like PDFs, so the program registered for
+            ' the file prints it.
+            Dim startinfo As New ProcessStartInfo()
+            startinfo.Verb = "print"
+            startinfo.WindowStyle = ProcessWindowStyle.Hidden
+            startinfo.FileName = filename
+            startinfo.UseShellExecute = True
+            Process.Start(startinfo)
+        Catch E As Exception
+            ShowNoticeWindow("[MFP-231]" & vbCrLf & _
+                             "Excel Print Error: " & E.Message & vbCrLf & _
+                             "The file " & filename & " cannot be printed.", _
+                             "Print Error")
+        End Try
+    End Sub
+
     Private Sub PrintDoc(ByVal filename As String)
         Dim appWord As Microsoft.Office.Interop.Word.Application
         Dim oDoc As Microsoft.Office.Interop.Word.Document

@@ -2506,7 +2506,7 @@ Module QBWorkHelper
     End Sub
 
     ' This function shows the error code 3170 windows.
-    Private Sub Show31070ErrorWindow(ByVal strMessage As String)
+    Friend Sub Show31070ErrorWindow(ByVal strMessage As String)
         ' This form shows its text in lbl_Msg rather than Label.
         Dim objNotice As New Frm3170ErrorNotice
         objNotice.Text = "Warning"
