@@ -1172,16 +1172,16 @@ Namespace QBFC5Lib
             End Get
         End Property
         Private Function GetAt_IAccountRet(ByVal index As Integer) As IAccountRet Implements IAccountRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IAccountRet)
         End Function
         Private Function GetAt_IBillPaymentCheckRet(ByVal index As Integer) As IBillPaymentCheckRet Implements IBillPaymentCheckRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IBillPaymentCheckRet)
         End Function
         Private Function GetAt_IBillPaymentCreditCardRet(ByVal index As Integer) As IBillPaymentCreditCardRet Implements IBillPaymentCreditCardRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IBillPaymentCreditCardRet)
         End Function
         Private Function GetAt_IBillRet(ByVal index As Integer) As IBillRet Implements IBillRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IBillRet)
         End Function
         Private Sub Add_String(ByVal val As String) Implements IBSTRList.Add
             AppendNew().Element().InnerText = val
@@ -1190,31 +1190,31 @@ Namespace QBFC5Lib
             Return Items()(index).InnerText
         End Function
         Private Function GetAt_ICheckRet(ByVal index As Integer) As ICheckRet Implements ICheckRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), ICheckRet)
         End Function
         Private Function GetAt_ICreditCardChargeRet(ByVal index As Integer) As ICreditCardChargeRet Implements ICreditCardChargeRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), ICreditCardChargeRet)
         End Function
         Private Function GetAt_ICreditCardCreditRet(ByVal index As Integer) As ICreditCardCreditRet Implements ICreditCardCreditRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), ICreditCardCreditRet)
         End Function
         Private Function GetAt_ICreditMemoRet(ByVal index As Integer) As ICreditMemoRet Implements ICreditMemoRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), ICreditMemoRet)
         End Function
         Private Function GetAt_ICustomerRet(ByVal index As Integer) As ICustomerRet Implements ICustomerRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), ICustomerRet)
         End Function
         Private Function GetAt_IDataEvent(ByVal index As Integer) As IDataEvent Implements IDataEventList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IDataEvent)
         End Function
         Private Function GetAt_IDataExtRet(ByVal index As Integer) As IDataExtRet Implements IDataExtRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IDataExtRet)
         End Function
         Private Function GetAt_IDepositRet(ByVal index As Integer) As IDepositRet Implements IDepositRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IDepositRet)
         End Function
         Private Function GetAt_IEmployeeRet(ByVal index As Integer) As IEmployeeRet Implements IEmployeeRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IEmployeeRet)
         End Function
         Private Sub Add_ENAssignToObject(ByVal val As ENAssignToObject) Implements IENAssignToObjectList.Add
             AppendNew().Element().InnerText = EnumText(val)
@@ -1253,19 +1253,19 @@ Namespace QBFC5Lib
             Return CType(EnumValue(GetType(ENTxnEventType), Items()(index).InnerText), ENTxnEventType)
         End Function
         Private Function GetAt_IEstimateRet(ByVal index As Integer) As IEstimateRet Implements IEstimateRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IEstimateRet)
         End Function
         Private Function GetAt_IInventoryAdjustmentRet(ByVal index As Integer) As IInventoryAdjustmentRet Implements IInventoryAdjustmentRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IInventoryAdjustmentRet)
         End Function
         Private Function GetAt_IInvoiceRet(ByVal index As Integer) As IInvoiceRet Implements IInvoiceRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IInvoiceRet)
         End Function
         Private Function GetAt_IItemReceiptRet(ByVal index As Integer) As IItemReceiptRet Implements IItemReceiptRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IItemReceiptRet)
         End Function
         Private Function GetAt_IJournalEntryRet(ByVal index As Integer) As IJournalEntryRet Implements IJournalEntryRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IJournalEntryRet)
         End Function
         Private Function Append_IListEventSubscription() As IListEventSubscription Implements IListEventSubscriptionList.Append
             Return AppendNew()
@@ -1274,61 +1274,61 @@ Namespace QBFC5Lib
             Return AppendNew()
         End Function
         Private Function GetAt_IORCreditMemoLineRet(ByVal index As Integer) As IORCreditMemoLineRet Implements IORCreditMemoLineRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IORCreditMemoLineRet)
         End Function
         Private Function GetAt_IOREstimateLineRet(ByVal index As Integer) As IOREstimateLineRet Implements IOREstimateLineRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IOREstimateLineRet)
         End Function
         Private Function GetAt_IORInvoiceLineRet(ByVal index As Integer) As IORInvoiceLineRet Implements IORInvoiceLineRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IORInvoiceLineRet)
         End Function
         Private Function GetAt_IORItemRet(ByVal index As Integer) As IORItemRet Implements IORItemRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IORItemRet)
         End Function
         Private Function GetAt_IORJournalLine(ByVal index As Integer) As IORJournalLine Implements IORJournalLineList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IORJournalLine)
         End Function
         Private Function GetAt_IORPurchaseOrderLineRet(ByVal index As Integer) As IORPurchaseOrderLineRet Implements IORPurchaseOrderLineRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IORPurchaseOrderLineRet)
         End Function
         Private Function GetAt_IORSalesOrderLineRet(ByVal index As Integer) As IORSalesOrderLineRet Implements IORSalesOrderLineRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IORSalesOrderLineRet)
         End Function
         Private Function GetAt_IORSalesReceiptLineRet(ByVal index As Integer) As IORSalesReceiptLineRet Implements IORSalesReceiptLineRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IORSalesReceiptLineRet)
         End Function
         Private Function GetAt_IOtherNameRet(ByVal index As Integer) As IOtherNameRet Implements IOtherNameRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IOtherNameRet)
         End Function
         Private Function GetAt_IPurchaseOrderRet(ByVal index As Integer) As IPurchaseOrderRet Implements IPurchaseOrderRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IPurchaseOrderRet)
         End Function
         Private Function GetAt_IReceivePaymentRet(ByVal index As Integer) As IReceivePaymentRet Implements IReceivePaymentRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IReceivePaymentRet)
         End Function
         Private Function GetAt_IRequest(ByVal index As Integer) As IRequest Implements IRequestList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IRequest)
         End Function
         Private Function GetAt_IResponse(ByVal index As Integer) As IResponse Implements IResponseList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IResponse)
         End Function
         Private Function GetAt_ISalesOrderRet(ByVal index As Integer) As ISalesOrderRet Implements ISalesOrderRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), ISalesOrderRet)
         End Function
         Private Function GetAt_ISalesReceiptRet(ByVal index As Integer) As ISalesReceiptRet Implements ISalesReceiptRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), ISalesReceiptRet)
         End Function
         Private Function GetAt_ISalesTaxPaymentCheckRet(ByVal index As Integer) As ISalesTaxPaymentCheckRet Implements ISalesTaxPaymentCheckRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), ISalesTaxPaymentCheckRet)
         End Function
         Private Function Append_ITxnEventSubscription() As ITxnEventSubscription Implements ITxnEventSubscriptionList.Append
             Return AppendNew()
         End Function
         Private Function GetAt_IVendorCreditRet(ByVal index As Integer) As IVendorCreditRet Implements IVendorCreditRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IVendorCreditRet)
         End Function
         Private Function GetAt_IVendorRet(ByVal index As Integer) As IVendorRet Implements IVendorRetList.GetAt
-            Return GetAt(index)
+            Return DirectCast(GetAt(index), IVendorRet)
         End Function
     End Class
 
