@@ -194,7 +194,7 @@ Namespace QBFC5Lib
             Next
             For Each objFilter As XmlElement In objRq.SelectNodes("*[contains(name(), 'Filter')]")
                 If Not Matches(Field(objRecord, "FullName"), objFilter("NameFilter"), "Name") Then Return False
-                If Not Matches(Field(objRecord, "RefNumber"), objFilter("RefNumberFilter"), "RefNumber") Then Return False
+                If Not Matches(Field(objRecord, "RefNumber"), If(objFilter("RefNumberFilter"), If(objFilter("RefNumber") Is Nothing, Nothing, objFilter)), "RefNumber") Then Return False
                 If Not AnyOf(objRecord.SelectNodes(".//CustomerRef/FullName|.//VendorRef/FullName|.//PayeeEntityRef/FullName|.//EntityRef/FullName"), objFilter.SelectNodes("EntityFilter/FullName")) Then Return False
                 If Not AnyOf(objRecord.SelectNodes(".//ItemRef/FullName|.//ItemSalesTaxRef/FullName"), objFilter.SelectNodes("ItemFilter/FullName")) Then Return False
                 If Not InRange(Field(objRecord, "TxnDate"), objFilter.SelectSingleNode(".//FromTxnDate"), objFilter.SelectSingleNode(".//ToTxnDate")) Then Return False
