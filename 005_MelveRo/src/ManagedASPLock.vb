@@ -2,36 +2,37 @@ Option Explicit On
 
 Imports System.Runtime.InteropServices
 
+' Structure strings are LPWStr, not BStr: Mono marshals no BStr field ("marshaling conversion 3 not implemented").
 Public Class ManagedASPLock
 
     Public Structure CompanyInformation
-        <MarshalAs(UnmanagedType.BStr)> Public Name As String
-        <MarshalAs(UnmanagedType.BStr)> Public MainPhoneNumber As String
-        <MarshalAs(UnmanagedType.BStr)> Public SupportPhoneNumber As String
-        <MarshalAs(UnmanagedType.BStr)> Public SupportEmail As String
-        <MarshalAs(UnmanagedType.BStr)> Public WebsiteURL As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public Name As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public MainPhoneNumber As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public SupportPhoneNumber As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public SupportEmail As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public WebsiteURL As String
     End Structure
 
     Public Structure LicenseInformation
         <MarshalAs(UnmanagedType.Struct)> Public CompanyInformation As CompanyInformation
-        <MarshalAs(UnmanagedType.BStr)> Public ProductWebsiteURL As String
-        <MarshalAs(UnmanagedType.BStr)> Public ProgramName As String
-        <MarshalAs(UnmanagedType.BStr)> Public ProgramDisplayName As String
-        <MarshalAs(UnmanagedType.BStr)> Public VersionNumber As String
-        <MarshalAs(UnmanagedType.BStr)> Public LicenseFileName As String
-        <MarshalAs(UnmanagedType.BStr)> Public ProductPassword As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public ProductWebsiteURL As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public ProgramName As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public ProgramDisplayName As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public VersionNumber As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public LicenseFileName As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public ProductPassword As String
         Public ProductID As Integer
         Public NumberOfDemoDays As Integer
     End Structure
 
     Public Structure UserInformation
-        <MarshalAs(UnmanagedType.BStr)> Public Username As String
-        <MarshalAs(UnmanagedType.BStr)> Public Password As String
-        <MarshalAs(UnmanagedType.BStr)> Public ActivationCode As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public Username As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public Password As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public ActivationCode As String
     End Structure
 
     Public Structure AdditionalOptions
-        <MarshalAs(UnmanagedType.BStr)> Public ResourceDLL As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public ResourceDLL As String
         Public RegistrationType As Integer
     End Structure
 
@@ -45,28 +46,36 @@ Public Class ManagedASPLock
 
     Public Structure ManualRegistration
         Public productID As Integer
-        <MarshalAs(UnmanagedType.BStr)> Public productPassword As String
-        <MarshalAs(UnmanagedType.BStr)> Public salutation As String
-        <MarshalAs(UnmanagedType.BStr)> Public firstName As String
-        <MarshalAs(UnmanagedType.BStr)> Public middleInitial As String
-        <MarshalAs(UnmanagedType.BStr)> Public lastName As String
-        <MarshalAs(UnmanagedType.BStr)> Public streetAddress As String
-        <MarshalAs(UnmanagedType.BStr)> Public city As String
-        <MarshalAs(UnmanagedType.BStr)> Public state As String
-        <MarshalAs(UnmanagedType.BStr)> Public country As String
-        <MarshalAs(UnmanagedType.BStr)> Public zipCode As String
-        <MarshalAs(UnmanagedType.BStr)> Public phoneNumber As String
-        <MarshalAs(UnmanagedType.BStr)> Public faxNumber As String
-        <MarshalAs(UnmanagedType.BStr)> Public email As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public productPassword As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public salutation As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public firstName As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public middleInitial As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public lastName As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public streetAddress As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public city As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public state As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public country As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public zipCode As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public phoneNumber As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public faxNumber As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public email As String
         Public hostID As UInteger
-        <MarshalAs(UnmanagedType.BStr)> Public CDKey As String
-        <MarshalAs(UnmanagedType.BStr)> Public promotionCode As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public CDKey As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public promotionCode As String
     End Structure
+
+    Public Enum RegistryValidation
+        Success = 0
+    End Enum
+
+    Public Enum LicensingActivationCodes
+        Success = 0
+    End Enum
 
     Public Structure ActivateLicenseResult
         Public AuthenticationStatus As Boolean
         Public ErrorCode As Integer
-        <MarshalAs(UnmanagedType.BStr)> Public ErrorReason As String
+        <MarshalAs(UnmanagedType.LPWStr)> Public ErrorReason As String
     End Structure
 
 

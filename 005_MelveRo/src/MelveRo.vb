@@ -13,6 +13,8 @@ Public Class MelveRo
     Public Enum SoftwareType
         Server
         Desktop
+        Server_Valid = Server
+        Desktop_Valid = Desktop
     End Enum
 
     ''' <summary>
@@ -99,7 +101,7 @@ Public Class MelveRo
 
     ''' <summary>
     ''' OK on the main dialog opens ActivateProduct. There, Yes leads to online activation and OK to
-    ''' phone activation. The method returns the chosen form's Success value, True for No on the
+    ''' phone activation. The method returns the chosen form's Success value, True for Ignore on the
     ''' main dialog, and False for Cancel.
     ''' </summary>
     Private Function StartDemoWindow() As Boolean
@@ -161,7 +163,7 @@ Public Class MelveRo
 
                 End If
 
-            ElseIf objResult = DialogResult.No Then
+            ElseIf objResult = DialogResult.Ignore Then
                 bReExit = True
                 bKeepgoing = False
 
