@@ -1,3 +1,4 @@
+Imports System.Linq
 Imports System.Reflection
 
 ''' <summary>
@@ -7,7 +8,8 @@ Imports System.Reflection
 ''' form with that caption or type name is open, and logs "caption: message" in Seen. If a step's
 ''' form is not open within 20 seconds, the driver gives up its steps and answers Cancel to each
 ''' visible form, topmost first (Mono's Close keeps a reshown dialog's last DialogResult), so the code
-''' under test unwinds and the test ends with Pending > 0.
+''' under test unwinds and the test ends with Pending > 0. A modal form that no step expects is logged
+''' ("Unexpected ...") and cancelled after 10 seconds, and counts in Pending too.
 ''' Under Mono a MsgBox is a Form (MessageBox+MessageBoxForm) listed in Application.OpenForms.
 ''' </summary>
 Friend NotInheritable Class DialogDriver
@@ -52,10 +54,16 @@ Friend NotInheritable Class DialogDriver
                 intMissed = queSteps.Count
                 queSteps.Clear()
             End If
-        ElseIf intMissed > 0 Then
+        Else
+            ' A dialog no step expects is logged, counted and cancelled after 10 seconds.
             Dim objTop As Form = FindForm(Nothing)
-            If objTop IsNot Nothing Then objTop.DialogResult = DialogResult.Cancel
-            If objTop IsNot Nothing AndAlso Not objTop.Modal Then objTop.Close()
+            If objTop Is Nothing OrElse (intMissed = 0 AndAlso (Not objTop.Modal OrElse (Date.Now - datLast).TotalSeconds < 10)) Then Return
+            If intMissed = 0 Then
+                intMissed = 1
+                Seen.Add("Unexpected " & objTop.Text & ": " & MessageText(objTop))
+            End If
+            objTop.DialogResult = DialogResult.Cancel
+            If Not objTop.Modal Then objTop.Close()
         End If
     End Sub
 
@@ -78,11 +86,11 @@ Friend NotInheritable Class DialogDriver
         Return Nothing
     End Function
 
-    ''' <summary>A message box's text, "" for other forms.</summary>
+    ''' <summary>A message box's text; for other forms the text of their labels.</summary>
     Friend Shared Function MessageText(ByVal objForm As Form) As String
         Dim fldText As FieldInfo = objForm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-        If fldText Is Nothing Then Return ""
-        Return CStr(fldText.GetValue(objForm))
+        If fldText IsNot Nothing Then Return CStr(fldText.GetValue(objForm))
+        Return String.Join(" ", objForm.Controls.OfType(Of Label)().Select(Function(l) l.Text))
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose

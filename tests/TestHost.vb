@@ -21,7 +21,7 @@ Friend Module TestHost
     ''' <summary>The QuickBooks stand-in: a fresh copy of the sample company file (QB_COMPANY_FILE), QuickBooks
     ''' installed in the versions given, and no "Subscription Mode" yet. Returns the company file.</summary>
     Friend Function UseQuickBooks(ByVal ParamArray strVersions() As String) As String
-        Dim strFile As String = Path.Combine(Path.GetTempPath(), "company-" & Guid.NewGuid().ToString("N") & ".xml")
+        Dim strFile As String = Path.Combine(Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "qb-" & Guid.NewGuid().ToString("N"))).FullName, "company.xml")
         File.Copy(Path.Combine(strRoot, "stubs", "QBFC5Lib", "samples", "company.xml"), strFile)
         Environment.SetEnvironmentVariable("QB_COMPANY_FILE", strFile)
         QBFC5Lib.QuickBooksInstall.SetVersions(strVersions)

@@ -1,0 +1,37 @@
+Imports System.IO
+Imports System.Linq
+Imports System.Xml.Linq
+Imports Xunit
+
+' 004_ElneDor, the add-in: started as QuickBooks starts it (a Callback, then inform with event XML).
+Public Class ElneDorTests
+
+    ' E1: the first event on a company file that has never seen the add-in sets it up: the custom-field
+    ' definitions and the company markers in the company file, the hidden note folder with the (empty)
+    ' path-mapping file; a second open reads them back and sets up nothing more.
+    <Fact>
+    Public Sub FirstOpenOfACompanyFile_SetsUpTheAddIn()
+        Dim objDriver As New DialogDriver
+        Dim objAddIn As ElneDor.Callback = AddInHost.NewAddInPastTheGate()
+        objAddIn.inform(AddInHost.MenuEvent("Linked2005"))
+        AddInHost.CloseForms()
+
+        Dim objCompany As XElement = XElement.Load(Environment.GetEnvironmentVariable("QB_COMPANY_FILE"))
+        Dim strDefined As String() = objCompany.Elements("DataExtDefRet").Select(Function(x) x.Element("DataExtName").Value).ToArray()
+        Assert.Contains("LinkedFile01", strDefined)
+        Assert.Contains("LinkedFile10", strDefined)
+        Assert.Contains("DataExtDefinedAlreadyForGemini", strDefined)
+        Dim objMarkers = objCompany.Element("CompanyRet").Elements("DataExtRet").ToDictionary(Function(x) x.Element("DataExtName").Value, Function(x) x.Element("DataExtValue").Value)
+        Assert.Equal("DefinedFor3.6", objMarkers("DataExtDefinedAlreadyForGemini"))
+        Assert.Equal("Empty", objMarkers("RootOfTurboFolder"))
+        Dim strNoteFolder As String = Directory.GetDirectories(AddInHost.CompanyFolder()).Single()
+        Assert.Equal(1, Directory.GetFiles(strNoteFolder).Length)
+
+        Dim strBefore As String = File.ReadAllText(Environment.GetEnvironmentVariable("QB_COMPANY_FILE"))
+        AddInHost.PastTheGate(New ElneDor.Callback).inform(AddInHost.MenuEvent("Linked2005"))
+        AddInHost.CloseForms()
+        Assert.Empty(objDriver.Seen)
+        Assert.Equal(strBefore, File.ReadAllText(Environment.GetEnvironmentVariable("QB_COMPANY_FILE")))
+    End Sub
+
+End Class
