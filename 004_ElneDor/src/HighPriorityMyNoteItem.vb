@@ -44,10 +44,8 @@ Friend Class HighPriorityMyNoteItem
         strPreview = Preview
     End Sub
 
-    Public Sub setTimeAdded(ByVal TimeAdded As String)
-        ' CDate parses with the current culture and throws InvalidCastException for text that is
-        ' not a date.
-        dtTimeAdded = CDate(TimeAdded)
+    Public Sub setTimeAdded(ByVal TimeAdded As Date)
+        dtTimeAdded = TimeAdded
     End Sub
 
 #End Region
