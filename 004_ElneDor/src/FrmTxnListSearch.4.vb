@@ -8,6 +8,7 @@ Partial Friend Class FrmTxnListSearch
 	Private Const INT_MAX_SEARCH_RESULT As Integer = 1000
 	
 	Private enmQBRecordType As QBWorkHelper.QBRecordType
+	Private enmQBSearchMode As QBSearchMode
 	
 	Private bolConnectionOpen As Boolean
 	Private strSearchCriteria As String
@@ -22,7 +23,7 @@ Partial Friend Class FrmTxnListSearch
 	''' Runs one list query against the open company file for the current record type and fills the
 	''' result list box with each match and its linked documents.
 	''' </summary>
-	Private Sub btn_ListSearch_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub btn_ListSearch_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btn_ListSearch.Click
 		
 		' At least one of the three criteria must be ticked before any query is sent.
 		If Not cbx_ListEntityName.Checked And Not cbx_ListBalance.Checked And Not cbx_ListModDate.Checked Then

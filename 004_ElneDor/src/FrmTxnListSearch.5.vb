@@ -253,7 +253,7 @@ Partial Friend Class FrmTxnListSearch
 	''' The owner must be a FrmSLBase, or DirectCast throws. With nothing selected, the click does
 	''' nothing.
 	''' </summary>
-	Protected Overridable Sub btn_Select_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+	Protected Overridable Sub btn_Select_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_Select.Click
         If lbx_Result.SelectedIndex <> -1 Then
             DirectCast(Me.Owner, FrmSLBase).ShowGeminiWithNewlySearchedQBRecordAndList(lbx_Result.SelectedItem)
         End If
@@ -263,7 +263,7 @@ Partial Friend Class FrmTxnListSearch
 	''' <summary>
 	''' Same action as the Select button, so double-clicking a result behaves like pressing Select.
 	''' </summary>
-	Protected Overridable Sub lbx_Result_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+	Protected Overridable Sub lbx_Result_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lbx_Result.DoubleClick
         If lbx_Result.SelectedIndex <> -1 Then
             DirectCast(Me.Owner, FrmSLBase).ShowGeminiWithNewlySearchedQBRecordAndList(lbx_Result.SelectedItem)
         End If
@@ -356,7 +356,7 @@ Partial Friend Class FrmTxnListSearch
     ''' The Select, report and print buttons stay enabled only while a result is selected. The
     ''' selected item must be a QBRecordAndItsList, or CType throws.
     ''' </summary>
-    Private Sub lbx_Result_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub lbx_Result_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lbx_Result.SelectedValueChanged
 
         If lbx_Result.SelectedIndex.ToString = -1 Then
             btn_Select.Enabled = False
@@ -411,7 +411,7 @@ Partial Friend Class FrmTxnListSearch
 	''' In range mode this keeps From no later than To by pulling From back. The change fires the
 	''' From handler, but the two dates are then equal, so neither handler changes anything again.
 	''' </summary>
-	Private Sub dte_ListDateTo_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub dte_ListDateTo_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dte_ListDateTo.ValueChanged
         If rbt_ListRange.Checked Then
             If dte_ListDateTo.Value.CompareTo(dte_ListDateFrom.Value) < 0 Then
                 dte_ListDateFrom.Value = dte_ListDateTo.Value
@@ -423,7 +423,7 @@ Partial Friend Class FrmTxnListSearch
 	''' Mirror of the To handler: pushes To forward so it is never before From. In single-date mode
 	''' nothing is adjusted, since only From is used there.
 	''' </summary>
-	Private Sub dte_ListDateFrom_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub dte_ListDateFrom_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dte_ListDateFrom.ValueChanged
         If rbt_ListRange.Checked Then
             If dte_ListDateTo.Value.CompareTo(dte_ListDateFrom.Value) < 0 Then
                 dte_ListDateTo.Value = dte_ListDateFrom.Value
@@ -434,14 +434,14 @@ Partial Friend Class FrmTxnListSearch
     ''' <summary>
     ''' Same From-not-after-To rule for the transaction date pickers.
     ''' </summary>
-    Private Sub dte_TxnDateTo_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub dte_TxnDateTo_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dte_TxnDateTo.ValueChanged
         If rbt_TxnRange.Checked Then
             If dte_TxnDateTo.Value.CompareTo(dte_TxnDateFrom.Value) < 0 Then
                 dte_TxnDateFrom.Value = dte_TxnDateTo.Value
             End If
         End If
     End Sub
-    Private Sub dte_TxnDateFrom_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub dte_TxnDateFrom_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dte_TxnDateFrom.ValueChanged
         If rbt_TxnRange.Checked Then
             If dte_TxnDateTo.Value.CompareTo(dte_TxnDateFrom.Value) < 0 Then
                 dte_TxnDateTo.Value = dte_TxnDateFrom.Value
