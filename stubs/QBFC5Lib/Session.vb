@@ -10,7 +10,7 @@ Imports Microsoft.Win32
 Namespace QBFC5Lib
 
     Public Class QBSessionManagerClass
-        Implements IQBSessionManager
+        Implements QBSessionManager
 
         ''' <summary>The company file of the session begun, Nothing outside a session.</summary>
         Private strSessionFile As String
@@ -304,10 +304,12 @@ Namespace QBFC5Lib
 
     End Class
 
-    ''' <summary>The SDK's creatable session manager.</summary>
-    Public Class QBSessionManager
-        Inherits QBSessionManagerClass
-    End Class
+    ''' <summary>The SDK's creatable session manager: as in its interop, an interface that New makes a
+    ''' QBSessionManagerClass of, so code may also hold a New QBSessionManagerClass in it.</summary>
+    <ComImport, Guid("5B0A6C2E-8D3F-4E71-9A64-0C2F1B7D3E95"), CoClass(GetType(QBSessionManagerClass))>
+    Public Interface QBSessionManager
+        Inherits IQBSessionManager
+    End Interface
 
     ''' <summary>
     ''' Stands for QuickBooks' installation: writes the keys an installed QuickBooks leaves under
