@@ -1,4 +1,3 @@
-Imports System.Linq
 Imports System.Reflection
 
 ''' <summary>
@@ -86,11 +85,11 @@ Friend NotInheritable Class DialogDriver
         Return Nothing
     End Function
 
-    ''' <summary>A message box's text; for other forms the text of their labels.</summary>
+    ''' <summary>A message box's text, "" for other forms.</summary>
     Friend Shared Function MessageText(ByVal objForm As Form) As String
         Dim fldText As FieldInfo = objForm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-        If fldText IsNot Nothing Then Return CStr(fldText.GetValue(objForm))
-        Return String.Join(" ", objForm.Controls.OfType(Of Label)().Select(Function(l) l.Text))
+        If fldText Is Nothing Then Return ""
+        Return CStr(fldText.GetValue(objForm))
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
