@@ -10,10 +10,17 @@ Friend Module AddInHost
     ''' fields set from the test. QuickBooks (2005) is installed with the add-in subscribed (the mode 002 leaves),
     ''' and a fresh copy of the sample company file is open.</summary>
     Friend Function NewAddInPastTheGate() As ElneDor.Callback
-        TestHost.UseQuickBooks("15.0")
+        UseSubscribedQuickBooks()
+        Return PastTheGate(New ElneDor.Callback)
+    End Function
+
+    ''' <summary>QuickBooks 2005 with the add-in subscribed (the mode 002 leaves) and the scanner control
+    ''' registered through the regsvr32 stand-in; returns the fresh company file.</summary>
+    Friend Function UseSubscribedQuickBooks() As String
+        Dim strFile As String = TestHost.UseQuickBooks("15.0")
         Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\Personable\SourceLink").SetValue("Subscription Mode", "QuickBooks2005Mode")
         TestHost.UseRegsvr32Log()
-        Return PastTheGate(New ElneDor.Callback)
+        Return strFile
     End Function
 
     Friend Function PastTheGate(ByVal objCallback As ElneDor.Callback) As ElneDor.Callback

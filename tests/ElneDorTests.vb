@@ -6,6 +6,19 @@ Imports Xunit
 ' 004_ElneDor, the add-in: started as QuickBooks starts it (a Callback, then inform with event XML).
 Public Class ElneDorTests
 
+    ' The licence gate in inform stays in force. Started as the README starts the host example, the licence
+    ' stand-in refuses: the trial dialog opens (Exit), the add-in says the licence is not valid, and the
+    ' company file is left as it was.
+    <Fact>
+    Public Sub HostExample_LicenceRefused_ShowsTheTrialDialogAndSetsUpNothing()
+        Dim strFile As String = AddInHost.UseSubscribedQuickBooks()
+        Dim strBefore As String = File.ReadAllText(strFile)
+        Dim strEvent As String = Path.Combine(TestHost.strRoot, "004_ElneDor", "example", "events", "linked2005-invoice.xml")
+        Dim strSeen As String = TestHost.RunProgram("ElneDorHost.exe", "Exit", "OK", "--", strEvent)
+        Assert.Equal({"Form: ActivationMain", "Form: FrmLargeNotice"}, strSeen.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(s) s.Trim()))
+        Assert.Equal(strBefore, File.ReadAllText(strFile))
+    End Sub
+
     ' E1: the first event on a company file that has never seen the add-in sets it up: the custom-field
     ' definitions and the company markers in the company file, the hidden note folder with the (empty)
     ' path-mapping file; a second open reads them back and sets up nothing more.

@@ -3,20 +3,21 @@ Imports System.Linq
 ' Test helper for programs that end the process (VB End) or wait on message boxes: runs the program
 ' given (its Main, in this process) and answers its windows. Each message box is written to stdout
 ' ("MsgBox: text") and closed; a form with a button whose text is the next answer given is written
-' ("Form: name") and the button clicked. Usage: Launcher.exe program.exe [answer ...]
+' ("Form: name") and the button clicked. Arguments after "--" go to the program.
+' Usage: Launcher.exe program.exe [answer ...] [-- argument ...]
 Module Launcher
 
     Private ReadOnly objAnswers As New Queue(Of String)
 
     <STAThread()>
     Function Main(ByVal strArgs() As String) As Integer
-        For Each strAnswer As String In strArgs.Skip(1)
+        For Each strAnswer As String In strArgs.Skip(1).TakeWhile(Function(s) s <> "--")
             objAnswers.Enqueue(strAnswer)
         Next
         Dim objTimer As New Timer With {.Interval = 200}
         AddHandler objTimer.Tick, AddressOf Answer
         objTimer.Start()
-        Return AppDomain.CurrentDomain.ExecuteAssembly(strArgs(0))
+        Return AppDomain.CurrentDomain.ExecuteAssembly(strArgs(0), strArgs.SkipWhile(Function(s) s <> "--").Skip(1).ToArray())
     End Function
 
     Private Sub Answer(ByVal sender As Object, ByVal e As EventArgs)
