@@ -75,9 +75,13 @@ Namespace QBFC5Lib
             objData.Load(strFile)
             Dim strBefore As String = objData.OuterXml
             Dim objResponses As XmlElement = NewSet(objSet.Name.Replace("Rq", "Rs")).objElem
+            ' A read-only company file stands for a user without permission to change it.
+            Dim bolReadOnly As Boolean = (File.GetAttributes(strFile) And FileAttributes.ReadOnly) <> 0
             For Each objRq As XmlElement In objSet.ChildNodes
                 Dim objRs As XmlElement = CType(objResponses.AppendChild(objResponses.OwnerDocument.CreateElement(objRq.Name.Replace("Rq", "Rs"))), XmlElement)
-                If AnswerOne(objData.DocumentElement, objRq, objRs) >= 1000 AndAlso objSet.GetAttribute("onError") <> "Continue" Then Exit For
+                Dim intCode As Integer = If(bolReadOnly AndAlso Not objRq.Name.EndsWith("QueryRq"),
+                    Status(objRs, 3260, "Insufficient permission level to perform this action."), AnswerOne(objData.DocumentElement, objRq, objRs))
+                If intCode >= 1000 AndAlso objSet.GetAttribute("onError") <> "Continue" Then Exit For
             Next
             If objData.OuterXml <> strBefore Then objData.Save(strFile)
             Return New QBNode(objResponses, False)
