@@ -117,6 +117,156 @@ Public Class LinkTests
         Assert.Equal({"3/10", "a.pdf [icon]", "b.txt [icon]", Path.GetFileName(AddInHost.CompanyFolder()) & " [icon]"}, Shown(DialogDriver.FindForm("FrmMainWindow")).Skip(4))
     End Sub
 
+    ' E10 rests on: ten links at most. A pick that would pass ten is refused whole; a full list refuses before
+    ' the dialog opens.
+    <Fact>
+    Public Sub AddLinks_TenAtMost()
+        Dim strNames As String() = Enumerable.Range(1, 11).Select(Function(i) "f" & i & ".txt").ToArray()
+        Files(strNames)
+        Dim objWindow As Form = Open("Linked2005", INVOICE)
+        AddFiles(objWindow, strNames.Take(9).ToArray())
+        Pick(strNames.Skip(9).ToArray())
+        Answer("FrmSmallNotice", "OK")
+        Menu(objWindow, "Add a File Link...")
+        Assert.Equal("9/10", Shown(objWindow)(4))
+        AddFiles(objWindow, strNames(9))
+        Answer("FrmSmallNotice", "OK")
+        Menu(objWindow, "Add a File Link...")
+        Assert.Equal({"You cannot link more than 10 items.", "You cannot link more than 10 items."}, lstSaid)
+        Assert.Equal("10/10", Shown(objWindow)(4))
+        Assert.Equal(0, objDriver.Pending)
+        Discard()
+    End Sub
+
+    ' E12 rests on: a save keeps the record's slot count; fewer links end at an earlier "E" slot (the later
+    ' slots keep their old values, unread), none write "N|count|" into the first slot.
+    <Fact>
+    Public Sub Save_FewerLinksOrNone_KeepTheSlotCount()
+        Files("a.pdf", "b.txt", "c.txt")
+        Store("InvoiceRet", "C|3|" & strFolder & "a.pdf", "C|3|" & strFolder & "b.txt", "E|3|" & strFolder & "c.txt")
+        For Each intRows As Integer() In {({0, 1}), ({0})}
+            Dim objWindow As Form = Open("Linked2005", INVOICE)
+            For Each i As Integer In intRows
+                CType(DialogDriver.FindControl(objWindow, "lvw_List"), ListView).Items(i).Selected = True
+            Next
+            objDriver.Click("FrmCallee", "btnYes")
+            Menu(objWindow, "Remove Link")
+            Menu(objWindow, "Save and New")
+            Assert.Equal(If(intRows.Length = 2, "E|3|c.txt", "N|3|"), Stored("InvoiceRet")(0).Substring(13))
+            Assert.Equal({"C|3|b.txt", "E|3|c.txt"}, Stored("InvoiceRet").Skip(1).Select(Function(s) s.Substring(13)))
+        Next
+        Assert.Equal({"0/10"}, Shown(Open("Linked2005", INVOICE)).Skip(4))
+    End Sub
+
+    ' E2 rests on: a first slot left "D" by a save that did not finish is reported damaged and lists
+    ' nothing; a value not in the "prefix|count|path" form is reported and skipped.
+    <Fact>
+    Public Sub StoredLinks_DamagedOrMalformed_AreReported()
+        Store("InvoiceRet", "D|1|")
+        Store("CustomerRet", "C|1")
+        Answer("SourceLink", "OK")
+        Assert.Equal({"0/10"}, Shown(Open("Linked2005", INVOICE)).Skip(4))
+        Answer("Warning", "OK")
+        Assert.Equal({"0/10"}, Shown(Open("Linked2005", Window("List", "Customer", "80000001-1"))).Skip(4))
+        Assert.Equal({"Damaged file link has been found. SourceLink will reset the link." & vbNewLine & vbNewLine & "Please contact Exampleco Tech Support for more information.",
+                      "Error: Links are not saved properly."}, lstSaid)
+    End Sub
+
+    ' E2 rests on: with unsaved links in the window, Linked2005 asks first: on a record, whether to discard
+    ' them (Cancel keeps them); on the blank window, whether to keep them on the record (Yes adds them after
+    ' its stored links).
+    <Fact>
+    Public Sub Linked2005_WithUnsavedLinks_AsksFirst()
+        Files("a.pdf", "b.pdf")
+        Store("InvoiceRet", "E|1|" & strFolder & "b.pdf")
+        Dim objWindow As Form = Open("Linked2005")
+        AddFiles(objWindow, "a.pdf")
+        Answer("FrmCallee", "btnYes")
+        Assert.Equal({"Invoice", "2/10", "b.pdf [icon]", "a.pdf [icon]"}, Shown(Open("Linked2005", INVOICE)).Where(Function(s, i) i = 0 OrElse i >= 4))
+        Answer("FrmCallee", "btnNo")
+        Assert.Equal({"Invoice", "2/10"}, Shown(Open("Linked2005", Window("List", "Vendor", "80000010-1"))).Where(Function(s, i) i = 0 OrElse i = 4))
+        Assert.Equal({"Would you like to keep existing linked file(s) in SourceLink to Invoice?", "Would you like to discard existing linked file(s) in SourceLink?"}, lstSaid)
+        Discard()
+    End Sub
+
+
+    ' E12 rests on: the after-link option copies (all linked files, after one question) or moves (each as
+    ' chosen, the plan shown first) the files into its folder, renamed as set, and links them there.
+    <Fact>
+    Public Sub Save_AfterLinkOption_CopiesOrMovesAndRenames()
+        Files("a.pdf", "b.txt")
+        Directory.CreateDirectory(Path.Combine(AddInHost.CompanyFolder(), "out"))
+        Dim objWindow As Form = Open("Linked2005", INVOICE)
+        Dim objConfig As Object = Config()
+        objConfig.EnableAfterLinkOption = True
+        objConfig.AfterLinkLocation = strFolder & "out\"
+        objConfig.AfterLinkMethod = 2 ' CopyTo
+        objConfig.AfterLinkAutoChange = 2 ' AutoName
+        AddFiles(objWindow, "a.pdf")
+        Answer("Save Options Notice - SourceLink", "OK")
+        Menu(objWindow, "Save and New")
+        Assert.Equal({"LinkedFile01=E|1|out\Mar0105.Invoice1001.$1250.Link1.pdf"}, Stored("InvoiceRet"))
+        objConfig.AfterLinkFileSelection = 2 ' UserSelection
+        objConfig.AfterLinkMethod = 1 ' MoveTo
+        objConfig.AfterLinkAutoChange = 3 ' CustomizedName: record type, ref. number, link number
+        objWindow = Open("Linked2005", Window("Txn", "Invoice", "1A-2"))
+        AddFiles(objWindow, "b.txt")
+        Answer("SourceLink", "OK")
+        Menu(objWindow, "Save and New")
+        Assert.Equal({"a.pdf", "company.xml"}, Directory.GetFiles(AddInHost.CompanyFolder()).Select(Function(s) Path.GetFileName(s)).OrderBy(Function(s) s))
+        Assert.Equal({"Invoice_1002_1.txt", "Mar0105.Invoice1001.$1250.Link1.pdf"}, Directory.GetFiles(Path.Combine(AddInHost.CompanyFolder(), "out")).Select(Function(s) Path.GetFileName(s)).OrderBy(Function(s) s))
+        Assert.Equal("The SourceLink will automatically copy the file(s) to the 'Copy To' location." & vbCrLf & "Do you want to proceed?", lstSaid(0))
+        Assert.Contains("Link 1 [b.txt] is going to be moved to: " & vbCrLf & strFolder & "out\Invoice_1002_1.txt", lstSaid(1))
+    End Sub
+
+    ' E12 rests on: with TurboFolder on, a save moves or copies the linked files into the record's own folder
+    ' of the TurboFolder tree, and a link removed from there goes to its Recycle Bin.
+    <Fact>
+    Public Sub Save_TurboFolder_MovesOrCopiesIntoTheRecordsFolder()
+        Files("a.pdf", "b.txt")
+        Dim objWindow As Form = Open("Linked2005", Window("List", "Vendor", "80000010-1"))
+        Dim objTree As Object = Activator.CreateInstance(GetType(ElneDor.Callback).Assembly.GetType("ElneDor.TurboFolderHelper"))
+        objTree.RootOfTurboFolder = strFolder & "TF"
+        objTree.CompanyFileName = "company.xml"
+        objTree.GetType().GetMethod("SetupTurboFolder", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(objTree, Nothing)
+        Dim objConfig As Object = Config()
+        objConfig.EnableTurboFolder = True
+        objConfig.RootOfTurboFolder = strFolder & "TF"
+        AddFiles(objWindow, "a.pdf")
+        Menu(objWindow, "Save and New")
+        objConfig.AfterLinkMethod = 2 ' CopyTo
+        objWindow = Open("Linked2005", Window("List", "Vendor", "80000010-1"))
+        AddFiles(objWindow, "b.txt")
+        Menu(objWindow, "Save and New")
+        Dim strRecordFolder As String = "TF\company.xml\Vendors\80000010-1\"
+        Assert.Equal({"LinkedFile01=C|2|" & strRecordFolder & "a.pdf", "LinkedFile02=E|2|" & strRecordFolder & "b.txt"}, Stored("VendorRet"))
+        objWindow = Open("Linked2005", Window("List", "Vendor", "80000010-1"))
+        CType(DialogDriver.FindControl(objWindow, "lvw_List"), ListView).Items(0).Selected = True
+        objDriver.Click("FrmCallee", "btnYes")
+        Menu(objWindow, "Remove Link")
+        Menu(objWindow, "Save and New")
+        Assert.Equal({"TF\company.xml\Recycle Bin\a.pdf", strRecordFolder & "b.txt", "b.txt", "company.xml"},
+                     Directory.GetFiles(AddInHost.CompanyFolder(), "*", SearchOption.AllDirectories).Select(Function(s) s.Substring(AddInHost.CompanyFolder().Length + 1).Replace("/", "\")).Where(Function(s) Not s.EndsWith(".dat")).OrderBy(Function(s) s, StringComparer.Ordinal))
+        Assert.Equal(0, objDriver.Pending)
+    End Sub
+
+    ' E12 rests on: a user without permission to change the company file is told so; nothing is written
+    ' and the links stay in the window.
+    <Fact>
+    Public Sub Save_WithoutPermission_IsRefused()
+        Files("a.pdf")
+        Dim objWindow As Form = Open("Linked2005", INVOICE)
+        AddFiles(objWindow, "a.pdf")
+        File.SetAttributes(Environment.GetEnvironmentVariable("QB_COMPANY_FILE"), FileAttributes.ReadOnly)
+        Answer("Frm3170ErrorNotice", "btn_Close")
+        Menu(objWindow, "Save and New")
+        File.SetAttributes(Environment.GetEnvironmentVariable("QB_COMPANY_FILE"), FileAttributes.Normal)
+        Assert.Equal({"Insufficient permission to modify this record in QuickBooks." & vbCrLf & vbCrLf & "Please contact your QuickBooks admin to verify the permission setting of the current user." & vbCrLf}, lstSaid)
+        Assert.Empty(Stored("InvoiceRet"))
+        Assert.Equal({"Invoice", "1/10", "a.pdf [icon]"}, Shown(objWindow).Where(Function(s, i) i = 0 OrElse i >= 4))
+        Discard()
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         AddInHost.CloseForms()
         objDriver.Dispose()
@@ -185,6 +335,12 @@ Public Class LinkTests
             File.WriteAllText(Path.Combine(AddInHost.CompanyFolder(), strName), strName)
         Next
     End Sub
+
+    ''' <summary>The settings the add-in holds (its GeminiConfig, read from the settings file on the first event).</summary>
+    Private Function Config() As Object
+        Dim objBase As Object = GetType(ElneDor.Callback).GetField("frmGeminiBase", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(objAddIn)
+        Return objBase.GetType().GetMethod("GetGeminiConfig", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(objBase, Nothing)
+    End Function
 
     ''' <summary>The record the add-in holds (its QBRecordItem), read late-bound.</summary>
     Private Function Record() As Object
