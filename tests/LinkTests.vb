@@ -152,8 +152,7 @@ Public Class LinkTests
             objDriver.Click("FrmCallee", "btnYes")
             Menu(objWindow, "Remove Link")
             Menu(objWindow, "Save and New")
-            Assert.Equal(If(intRows.Length = 2, "E|3|c.txt", "N|3|"), Stored("InvoiceRet")(0).Substring(13))
-            Assert.Equal({"C|3|b.txt", "E|3|c.txt"}, Stored("InvoiceRet").Skip(1).Select(Function(s) s.Substring(13)))
+            Assert.Equal({"LinkedFile01=" & If(intRows.Length = 2, "E|3|c.txt", "N|3|"), "LinkedFile02=C|3|b.txt", "LinkedFile03=E|3|c.txt"}, Stored("InvoiceRet"))
         Next
         Assert.Equal({"0/10"}, Shown(Open("Linked2005", INVOICE)).Skip(4))
     End Sub
@@ -164,7 +163,7 @@ Public Class LinkTests
     Public Sub StoredLinks_DamagedOrMalformed_AreReported()
         Store("InvoiceRet", "D|1|")
         Store("CustomerRet", "C|1")
-        Answer("SourceLink", "OK")
+        Answer("MessageBoxForm", "OK")
         Assert.Equal({"0/10"}, Shown(Open("Linked2005", INVOICE)).Skip(4))
         Answer("Warning", "OK")
         Assert.Equal({"0/10"}, Shown(Open("Linked2005", Window("List", "Customer", "80000001-1"))).Skip(4))
@@ -189,7 +188,6 @@ Public Class LinkTests
         Discard()
     End Sub
 
-
     ' E12 rests on: the after-link option copies (all linked files, after one question) or moves (each as
     ' chosen, the plan shown first) the files into its folder, renamed as set, and links them there.
     <Fact>
@@ -203,7 +201,7 @@ Public Class LinkTests
         objConfig.AfterLinkMethod = 2 ' CopyTo
         objConfig.AfterLinkAutoChange = 2 ' AutoName
         AddFiles(objWindow, "a.pdf")
-        Answer("Save Options Notice - SourceLink", "OK")
+        Answer("MessageBoxForm", "OK")
         Menu(objWindow, "Save and New")
         Assert.Equal({"LinkedFile01=E|1|out\Mar0105.Invoice1001.$1250.Link1.pdf"}, Stored("InvoiceRet"))
         objConfig.AfterLinkFileSelection = 2 ' UserSelection
@@ -211,7 +209,7 @@ Public Class LinkTests
         objConfig.AfterLinkAutoChange = 3 ' CustomizedName: record type, ref. number, link number
         objWindow = Open("Linked2005", Window("Txn", "Invoice", "1A-2"))
         AddFiles(objWindow, "b.txt")
-        Answer("SourceLink", "OK")
+        Answer("MessageBoxForm", "OK")
         Menu(objWindow, "Save and New")
         Assert.Equal({"a.pdf", "company.xml"}, Directory.GetFiles(AddInHost.CompanyFolder()).Select(Function(s) Path.GetFileName(s)).OrderBy(Function(s) s))
         Assert.Equal({"Invoice_1002_1.txt", "Mar0105.Invoice1001.$1250.Link1.pdf"}, Directory.GetFiles(Path.Combine(AddInHost.CompanyFolder(), "out")).Select(Function(s) Path.GetFileName(s)).OrderBy(Function(s) s))
