@@ -43,6 +43,7 @@ Public Class ElneDorTests
         Dim strBefore As String = File.ReadAllText(Environment.GetEnvironmentVariable("QB_COMPANY_FILE"))
         AddInHost.PastTheGate(New ElneDor.Callback).inform(AddInHost.MenuEvent("Linked2005"))
         AddInHost.CloseForms()
+        objDriver.Dispose()
         Assert.Empty(objDriver.Seen)
         Assert.Equal(strBefore, File.ReadAllText(Environment.GetEnvironmentVariable("QB_COMPANY_FILE")))
     End Sub

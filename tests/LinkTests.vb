@@ -19,6 +19,12 @@ Public Class LinkTests
 
     Private Shared ReadOnly INVOICE As String = Window("Txn", "Invoice", "1A-1")
 
+    ''' <summary>The main window opens as wide as the user left it (kept per user in the registry): wide
+    ''' enough here for the names the tests show.</summary>
+    Public Sub New()
+        Config().SLMainWidth = 600
+    End Sub
+
     ' E2: Linked2005 shows the record open in QuickBooks with its lines and its linked files, each with its
     ' icon (a missing file greyed); a record without links shows an empty list, and no record the blank window.
     <Fact>
@@ -101,7 +107,7 @@ Public Class LinkTests
 
     ' E12: Save writes the links into the record's custom fields LinkedFile01-10 in the code's own form
     ' ("C|count|path", the last "E|count|path", a folder ending in "\") and clears the window; the next
-    ' open reads them back.
+    ' open reads them back, in a main window as wide as the user left it.
     <Fact>
     Public Sub Save_WritesTheLinksAndTheNextOpenReadsThemBack()
         Files("a.pdf", "b.txt")
@@ -114,7 +120,9 @@ Public Class LinkTests
         Assert.Equal({"New Record", "0/10"}, Shown(objWindow).Where(Function(s, i) i = 0 OrElse i = 4))
         AddInHost.CloseForms()
         AddInHost.PastTheGate(New ElneDor.Callback).inform(AddInHost.MenuEvent("Linked2005", INVOICE))
-        Assert.Equal({"3/10", "a.pdf [icon]", "b.txt [icon]", Path.GetFileName(AddInHost.CompanyFolder()) & " [icon]"}, Shown(DialogDriver.FindForm("FrmMainWindow")).Skip(4))
+        objWindow = DialogDriver.FindForm("FrmMainWindow")
+        Assert.Equal({"3/10", "a.pdf [icon]", "b.txt [icon]", Path.GetFileName(AddInHost.CompanyFolder()) & " [icon]"}, Shown(objWindow).Skip(4))
+        Assert.Equal(600, objWindow.Width)
     End Sub
 
     ' E10 rests on: ten links at most. A pick that would pass ten is refused whole; a full list refuses before

@@ -38,6 +38,11 @@ Partial Friend Class FrmMainWindow
 
     ' The scan flag starts False each time the form loads.
     Me.bolScanInProgress = False
+
+    ' Loading scales the form by its font against AutoScaleBaseSize; the saved size is put back, or
+    ' each new main window would open wider than the one before.
+    Me.Width = CType(Me.Owner, FrmSLBase).GetGeminiConfig().SLMainWidth
+    Me.Height = CType(Me.Owner, FrmSLBase).GetGeminiConfig().SLMainHeight
   End Sub
 
   Private Sub FrmMainWindow_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
