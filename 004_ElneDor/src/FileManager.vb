@@ -6,7 +6,12 @@ Module FileManager
 
     Friend Sub LaunchShell(ByVal strFullFilePath As String)
         ' Launch any kind of app, just by looking what application should open it.
-        System.Diagnostics.Process.Start(strFullFilePath)
+        ' Mono's shell execute opens no document: on Unix the desktop's opener (xdg-open) does.
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            System.Diagnostics.Process.Start("xdg-open", """" & strFullFilePath.Replace("\", "/") & """")
+        Else
+            System.Diagnostics.Process.Start(strFullFilePath)
+        End If
 
     End Sub
 
@@ -64,6 +69,11 @@ Module FileManager
     Friend Sub OpenDirectory(ByVal strPath As String)
         Dim strExplorePath As String
 
+        ' Unix has no explorer.exe: the desktop's opener shows the folder.
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            LaunchShell(strPath)
+            Exit Sub
+        End If
         strExplorePath = Environment.SystemDirectory & "\..\explorer.exe "
 
         Shell(strExplorePath & strPath, AppWinStyle.NormalFocus)
