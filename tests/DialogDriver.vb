@@ -20,7 +20,11 @@ Friend NotInheritable Class DialogDriver
     Private datLast As Date = Date.Now
     Private intMissed As Integer
 
+    ''' <summary>Only the newest driver answers, so one a test left undisposed can't take another test's forms.</summary>
+    Private Shared objNewest As DialogDriver
+
     Friend Sub New()
+        objNewest = Me
         objTimer.Start()
     End Sub
 
@@ -42,6 +46,7 @@ Friend NotInheritable Class DialogDriver
     End Property
 
     Private Sub objTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles objTimer.Tick
+        If objNewest IsNot Me Then Return
         If queSteps.Count > 0 Then
             Dim objForm As Form = FindForm(queSteps.Peek().Key)
             If objForm IsNot Nothing Then

@@ -21,13 +21,18 @@ Public Class ElneDorTests
 
     ' E1: the first event on a company file that has never seen the add-in sets it up: the custom-field
     ' definitions and the company markers in the company file, the hidden note folder with the (empty)
-    ' path-mapping file; a second open reads them back and sets up nothing more.
+    ' path-mapping file; a second open reads them back and changes nothing.
     <Fact>
     Public Sub FirstOpenOfACompanyFile_SetsUpTheAddIn()
-        Dim objDriver As New DialogDriver
-        Dim objAddIn As ElneDor.Callback = AddInHost.NewAddInPastTheGate()
-        objAddIn.inform(AddInHost.MenuEvent("Linked2005"))
-        AddInHost.CloseForms()
+        Using objDriver As New DialogDriver
+            AddInHost.NewAddInPastTheGate().inform(AddInHost.MenuEvent("Linked2005"))
+            AddInHost.CloseForms()
+            Dim strBefore As String = File.ReadAllText(Environment.GetEnvironmentVariable("QB_COMPANY_FILE"))
+            AddInHost.PastTheGate(New ElneDor.Callback).inform(AddInHost.MenuEvent("Linked2005"))
+            AddInHost.CloseForms()
+            Assert.Empty(objDriver.Seen)
+            Assert.Equal(strBefore, File.ReadAllText(Environment.GetEnvironmentVariable("QB_COMPANY_FILE")))
+        End Using
 
         Dim objCompany As XElement = XElement.Load(Environment.GetEnvironmentVariable("QB_COMPANY_FILE"))
         Dim strDefined As String() = objCompany.Elements("DataExtDefRet").Select(Function(x) x.Element("DataExtName").Value).ToArray()
@@ -39,12 +44,6 @@ Public Class ElneDorTests
         Assert.Equal("Empty", objMarkers("RootOfTurboFolder"))
         Dim strNoteFolder As String = Directory.GetDirectories(AddInHost.CompanyFolder()).Single()
         Assert.Equal(1, Directory.GetFiles(strNoteFolder).Length)
-
-        Dim strBefore As String = File.ReadAllText(Environment.GetEnvironmentVariable("QB_COMPANY_FILE"))
-        AddInHost.PastTheGate(New ElneDor.Callback).inform(AddInHost.MenuEvent("Linked2005"))
-        AddInHost.CloseForms()
-        Assert.Empty(objDriver.Seen)
-        Assert.Equal(strBefore, File.ReadAllText(Environment.GetEnvironmentVariable("QB_COMPANY_FILE")))
     End Sub
 
 End Class
