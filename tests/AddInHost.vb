@@ -15,10 +15,21 @@ Friend Module AddInHost
     End Function
 
     ''' <summary>QuickBooks 2005 with the add-in subscribed (the mode 002 leaves) and the scanner control
-    ''' registered through the regsvr32 stand-in; returns the fresh company file.</summary>
+    ''' registered through the regsvr32 stand-in; returns the fresh company file. The add-in's values are set
+    ''' under its own spelling of its key, "Software\\Personable\\SourceLink": Mono caches each spelling of
+    ''' a key apart, so a value set under another may never reach the add-in in this process. Its HKCU values
+    ''' (window sizes, kept in the home folder, where Mono's autoscaling widens the main window at each close)
+    ''' are dropped too.</summary>
     Friend Function UseSubscribedQuickBooks() As String
         Dim strFile As String = TestHost.UseQuickBooks("15.0")
-        Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\Personable\SourceLink").SetValue("Subscription Mode", "QuickBooks2005Mode")
+        For Each objHive As Microsoft.Win32.RegistryKey In {Microsoft.Win32.Registry.LocalMachine, Microsoft.Win32.Registry.CurrentUser}
+            Using objKey As Microsoft.Win32.RegistryKey = objHive.CreateSubKey("Software\\Personable\\SourceLink")
+                For Each strName As String In objKey.GetValueNames()
+                    objKey.DeleteValue(strName)
+                Next
+            End Using
+        Next
+        Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\\Personable\\SourceLink").SetValue("Subscription Mode", "QuickBooks2005Mode")
         TestHost.UseRegsvr32Log()
         Return strFile
     End Function

@@ -184,7 +184,6 @@ Public Class MainWindowTests
             File.Delete(Path.Combine(strInstall, "SourceLinkHelp.chm"))
             objDriver.On("FrmSmallNotice", Answer("btn_OK"))
             objMain.menuItem_Help_GeminiHelp.PerformClick()
-            SetKey("Installation Path", Nothing)
             Assert.Equal({"SourceLink® Version: 1.0.0.0", "System ID: " & New MelveRo.MelveRo().GetHostID(), "True", "Could not find Help file. Please reinstall SourceLink."}, lstSaid)
 
             Assert.Equal({True, True}, {objMain.TopMost, objMain.menuItem_Option_AlwaysOnTop.Checked})
@@ -325,7 +324,6 @@ Public Class MainWindowTests
 
             SetKey("Subscription Mode", "QuickBooks2004Mode")
             objMain = Open(AddInHost.PastTheGate(New Callback), List("ItemService", "80000050-1"))
-            SetKey("Subscription Mode", "QuickBooks2005Mode")
             objDriver.On("FrmNotice", Answer("btn_OK"))
             objMain.menuItem_File_ShowInQB.PerformClick()
             Assert.Equal({"This record is not found in QuickBooks." & vbNewLine & "Please check if this record has been deleted in QuickBooks.",
@@ -390,29 +388,20 @@ Public Class MainWindowTests
 
 #Region "Helpers"
 
-    ''' <summary>A Callback past the licence gate on a fresh company copy in QuickBooks 2005 mode, with the given
-    ''' installation path, no window geometry kept from earlier opens, and a folder docs\ holding a.txt.</summary>
+    ''' <summary>A Callback past the licence gate on a fresh company copy, with the given installation path and a
+    ''' folder docs\ holding a.txt.</summary>
     Private Function NewAddIn(Optional ByVal strInstall As String = Nothing) As Callback
         AddInHost.UseSubscribedQuickBooks()
-        SetKey("Subscription Mode", "QuickBooks2005Mode")
-        SetKey("Installation Path", strInstall)
-        Using objKey As RegistryKey = Registry.CurrentUser.CreateSubKey(STR_KEY)
-            For Each strName As String In objKey.GetValueNames()
-                objKey.DeleteValue(strName)
-            Next
-        End Using
+        If strInstall IsNot Nothing Then SetKey("Installation Path", strInstall)
         strDocs = Directory.CreateDirectory(Path.Combine(AddInHost.CompanyFolder(), "docs")).FullName
         File.WriteAllText(Path.Combine(strDocs, "a.txt"), "a")
         Return AddInHost.PastTheGate(New Callback)
     End Function
 
-    ''' <summary>The add-in's key, spelled as the add-in spells it: Mono caches each spelling of a key apart, so a
-    ''' value set under "Software\Personable\SourceLink" may never reach the add-in's reads in this process.</summary>
-    Private Const STR_KEY As String = "Software\\Personable\\SourceLink"
-
-    ''' <summary>Sets (or, with Nothing, removes) a value under the add-in's key in HKLM.</summary>
+    ''' <summary>Sets (or, with Nothing, removes) a value under the add-in's key in HKLM, spelled as the add-in
+    ''' spells it (see AddInHost.UseSubscribedQuickBooks).</summary>
     Private Shared Sub SetKey(ByVal strName As String, ByVal strValue As String)
-        Using objKey As RegistryKey = Registry.LocalMachine.CreateSubKey(STR_KEY)
+        Using objKey As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\\Personable\\SourceLink")
             If strValue Is Nothing Then objKey.DeleteValue(strName, False) Else objKey.SetValue(strName, strValue)
         End Using
     End Sub
