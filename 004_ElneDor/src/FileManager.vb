@@ -144,7 +144,7 @@ Module FileManager
         Dim lenF As Integer
 
 
-        s2 = strFilePath.Split("\")
+        s2 = strFilePath.Split("\"c, "/"c)
         lenF = s2.Length() - 1
 
         Return s2(lenF)
@@ -183,7 +183,7 @@ Module FileManager
 
         Dim strDir As String
 
-        s2 = strFullPath.Split("\")
+        s2 = strFullPath.Split("\"c, "/"c)
         lenD = s2.Length() - 1
 
 

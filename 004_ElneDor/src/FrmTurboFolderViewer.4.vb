@@ -156,7 +156,7 @@ Partial Public Class FrmTurboFolderViewer
                             End If
 
                             Dim strDirs As String()
-                            strDirs = strVendorFolder.Split("\")
+                            strDirs = strVendorFolder.Split("\"c, "/"c)
 
                             ' With the separator added there are always at least two parts, so
                             ' this holds for every folder returned by GetDirectories.
@@ -1149,7 +1149,7 @@ Partial Public Class FrmTurboFolderViewer
 
                             'C:\\Company1\\Customer1\\
                             Dim strDirs As String()
-                            strDirs = strCustomerName.Split("\")
+                            strDirs = strCustomerName.Split("\"c, "/"c)
 
                             If strDirs.Length > 1 Then
 
@@ -2269,7 +2269,7 @@ Partial Public Class FrmTurboFolderViewer
                             Dim strDirs As String()
                             Dim strEmpName As String
 
-                            strDirs = strCurTxnID.Split("\")
+                            strDirs = strCurTxnID.Split("\"c, "/"c)
 
                             ' Always true once the separator is added, so every folder adds
                             ' one request and objEmployeeFolders(i) matches response i.
@@ -2404,7 +2404,7 @@ Partial Public Class FrmTurboFolderViewer
                             Dim strListIDCache As String
 
 
-                            strDirs = strCurTxnID.Split("\")
+                            strDirs = strCurTxnID.Split("\"c, "/"c)
 
                             ' Always true after the separator is added, so one request per
                             ' folder keeps objChartOfAccountFolders(i) aligned with response
@@ -2511,7 +2511,7 @@ Partial Public Class FrmTurboFolderViewer
                             Dim strListIDCache As String
 
 
-                            strDirs = strCurTxnID.Split("\")
+                            strDirs = strCurTxnID.Split("\"c, "/"c)
 
                             ' Always true after the separator is added, so
                             ' objJournalEntryFolders(i) matches response i.
@@ -2647,7 +2647,7 @@ Partial Public Class FrmTurboFolderViewer
                             Dim strDirs As String()
                             Dim strListIDCache As String
 
-                            strDirs = strCurTxnID.Split("\")
+                            strDirs = strCurTxnID.Split("\"c, "/"c)
 
                             ' Always true after the separator is added, so objItemFolders(i)
                             ' matches response i.
@@ -2868,7 +2868,7 @@ Partial Public Class FrmTurboFolderViewer
                             Dim strDirs As String()
                             Dim strListIDCache As String
 
-                            strDirs = strCurTxnID.Split("\")
+                            strDirs = strCurTxnID.Split("\"c, "/"c)
 
                             ' Always true after the separator is added, so
                             ' objOtherNameFolders(i) matches response i.
@@ -2969,7 +2969,7 @@ Partial Public Class FrmTurboFolderViewer
                             Dim strDirs As String()
                             Dim strListIDCache As String
 
-                            strDirs = strCurTxnID.Split("\")
+                            strDirs = strCurTxnID.Split("\"c, "/"c)
 
                             ' Always true after the separator is added, so objInvAdjFolders(i)
                             ' matches response i.
@@ -3085,7 +3085,7 @@ Partial Public Class FrmTurboFolderViewer
                             Dim strDirs As String()
                             Dim strListIDCache As String
 
-                            strDirs = strCurTxnID.Split("\")
+                            strDirs = strCurTxnID.Split("\"c, "/"c)
 
                             ' Always true after the separator is added, so objAccFolders(i)
                             ' matches response i. The recycle-bin move below depends on this.

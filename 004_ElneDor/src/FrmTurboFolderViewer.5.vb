@@ -425,7 +425,7 @@ Partial Public Class FrmTurboFolderViewer
   End Sub
 
   Private Function GetFileName(ByVal strFullPath As String) As String
-    Dim arrFileName() As String = strFullPath.Split(New Char() {"\"c})
+    Dim arrFileName() As String = strFullPath.Split(New Char() {"\"c, "/"c})
     ' Returns the text after the last backslash. For example, "P:\Docs\bill.pdf" gives "bill.pdf";
     ' a path ending in "\" gives "".
     Dim strTmp As String = arrFileName(arrFileName.Length - 1)
@@ -452,7 +452,7 @@ Partial Public Class FrmTurboFolderViewer
     If FileManager.FileExist(strFullPath) = True Then
       ' Set InitialDirectory
       Dim strInitialFolder As String = ""
-      Dim arr_FullPath() As String = strFullPath.Split(New Char() {"\"c})
+      Dim arr_FullPath() As String = strFullPath.Split(New Char() {"\"c, "/"c})
       ' Joins all segments except the file name, each followed by "\". For example,
       ' "P:\Docs\bill.pdf" gives "P:\Docs\" as the dialog's starting folder.
       For i As Integer = 0 To arr_FullPath.Length - 2
@@ -514,7 +514,7 @@ Partial Public Class FrmTurboFolderViewer
     If FileManager.FileExist(strFullPath) = True Then
       ' Set InitialDirectory
       Dim strInitialFolder As String = ""
-      Dim arr_FullPath() As String = strFullPath.Split(New Char() {"\"c})
+      Dim arr_FullPath() As String = strFullPath.Split(New Char() {"\"c, "/"c})
       For i As Integer = 0 To arr_FullPath.Length - 2
         strInitialFolder &= arr_FullPath(i) & "\"
       Next
