@@ -26,7 +26,7 @@ Partial Friend Class FrmConfiguration
         ' filled from left to right.
         If Not (cbb_TurboNameMyOwnName3.SelectedItem = GeminiConfig.AutoNameComponentType.Blank.ToString) AndAlso (cbb_TurboNameMyOwnName2.SelectedItem = GeminiConfig.AutoNameComponentType.Blank.ToString) Then
             ShowNoticeWindow("Invalid selection: Please select non-blank value on second box.", ContentAlignment.MiddleLeft)
-            cbb_AfterLinkMyOwnName3.SelectedItem = GeminiConfig.AutoNameComponentType.Blank.ToString
+            cbb_TurboNameMyOwnName3.SelectedItem = GeminiConfig.AutoNameComponentType.Blank.ToString
         End If
     End Sub
     ''' <summary>

@@ -85,6 +85,26 @@ Partial Public Class FrmTurboFolderViewer
     End Sub
 
 
+    ''' <summary>
+    ''' A click on the column the list is sorted by reverses the order; a click on another column
+    ''' sorts by it, ascending. Each list sorts with its own sorter.
+    ''' </summary>
+    Private Sub lvw_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lvw_QBRecord.ColumnClick, lvw_LinkedFile.ColumnClick
+        Dim objListView As ListView = CType(sender, ListView)
+        Dim objSorter As ListViewColumnSorter = CType(objListView.ListViewItemSorter, ListViewColumnSorter)
+        If e.Column = objSorter.SortColumn Then
+            If objSorter.Order = System.Windows.Forms.SortOrder.Ascending Then
+                objSorter.Order = System.Windows.Forms.SortOrder.Descending
+            Else
+                objSorter.Order = System.Windows.Forms.SortOrder.Ascending
+            End If
+        Else
+            objSorter.SortColumn = e.Column
+            objSorter.Order = System.Windows.Forms.SortOrder.Ascending
+        End If
+        objListView.Sort()
+    End Sub
+
     Private Sub lvw_LinkedFile_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lvw_LinkedFile.MouseUp
         If e.Button = Windows.Forms.MouseButtons.Right Then
             If lvw_LinkedFile.SelectedItems.Count = 1 Then
