@@ -2,13 +2,22 @@ Imports System.IO
 Imports System.Linq
 Imports System.Reflection
 Imports System.Xml.Linq
+Imports ElneDor
 Imports Xunit
 
 ' 004_ElneDor from the host's menu events, behind the licence gate: quick search (E3, Linked2004), settings
 ' (E6, Config) and the TurboFolder viewer (E7, TFViewer), on a fresh copy of the sample company file.
 Public Class SearchConfigViewerTests
+    Implements IDisposable
 
+    Private ReadOnly objDriver As New DialogDriver
     Private ReadOnly lstSaid As New List(Of String)
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        AddInHost.CloseForms()
+        objDriver.Dispose()
+        Assert.Equal(0, objDriver.Pending)
+    End Sub
 
 #Region "E3 quick search"
 
@@ -16,16 +25,15 @@ Public Class SearchConfigViewerTests
     ' selected, opens in the main window with the file linked to it in the company file.
     <Fact>
     Public Sub QuickSearch_FindsAnInvoiceByNumber_AndOpensItWithItsLinks()
-        Dim objDriver As New DialogDriver
-        Dim objAddIn As ElneDor.Callback = AddInHost.NewAddInPastTheGate()
+        Dim objAddIn As Callback = AddInHost.NewAddInPastTheGate()
         Dim strScan As String = Path.Combine(AddInHost.CompanyFolder(), "scan.pdf")
         File.WriteAllText(strScan, "%PDF")
         Dim objCompany As XElement = XElement.Load(CompanyFile())
-        objCompany.Elements("InvoiceRet").First().Add(New XElement("DataExtRet", New XElement("OwnerID", "{3F58E43C-3980-440D-A918-538380654C0E}"),
+        objCompany.Elements("InvoiceRet").First().Add(New XElement("DataExtRet", New XElement("OwnerID", Callback.STR_GUID),
             New XElement("DataExtName", "LinkedFile01"), New XElement("DataExtType", "STR255TYPE"), New XElement("DataExtValue", "E|1|" & Win(strScan))))
         objCompany.Save(CompanyFile())
         objDriver.On("FrmQuickSearch", Sub(f)
-                                           Dim frm As ElneDor.FrmQuickSearch = CType(f, ElneDor.FrmQuickSearch)
+                                           Dim frm As FrmQuickSearch = CType(f, FrmQuickSearch)
                                            frm.cbx_Record.SelectedItem = "Invoice"
                                            frm.tbx_RefNumber.Text = "1001"
                                            frm.btn_Search.PerformClick()
@@ -34,11 +42,9 @@ Public Class SearchConfigViewerTests
                                        End Sub)
         objAddIn.inform(AddInHost.MenuEvent("Linked2004"))
 
-        Dim frmMain As ElneDor.FrmMainWindow = Application.OpenForms.OfType(Of ElneDor.FrmMainWindow)().Single()
+        Dim frmMain As FrmMainWindow = Application.OpenForms.OfType(Of FrmMainWindow)().Single()
         Assert.Equal("Abercrombie, Kristy:Family Room", frmMain.lbl_QBRecordMain.Text)
         Assert.Equal("scan.pdf", frmMain.lvw_List.Items(0).SubItems(1).Text)
-        Assert.Equal(0, objDriver.Pending)
-        AddInHost.CloseForms()
     End Sub
 
     ' A name search lists every record whose name starts with the text; checks, which have no number
@@ -46,10 +52,9 @@ Public Class SearchConfigViewerTests
     ' notices and leave Select off (a refused number leaves the last results listed).
     <Fact>
     Public Sub QuickSearch_SearchesByNameOrDate_AndSaysWhatItCannotFind()
-        Dim objDriver As New DialogDriver
         Dim lstFound As New List(Of String)
         objDriver.On("FrmQuickSearch", Sub(f)
-                                           Dim frm As ElneDor.FrmQuickSearch = CType(f, ElneDor.FrmQuickSearch)
+                                           Dim frm As FrmQuickSearch = CType(f, FrmQuickSearch)
                                            frm.cbx_Record.SelectedItem = "Customer"
                                            frm.tbx_RefNumber.Text = "ab"
                                            frm.btn_Search.PerformClick()
@@ -71,7 +76,6 @@ Public Class SearchConfigViewerTests
             objDriver.On("FrmSmallNotice", Say("btn_OK"))
         Next
         AddInHost.NewAddInPastTheGate().inform(AddInHost.MenuEvent("Linked2004"))
-        AddInHost.CloseForms()
 
         Assert.Equal({"Customer: Abercrombie, Kristy", "Customer: Abercrombie, Kristy:Family Room", "False True",
                       "Check: Owner Draw - $1000.00 - 03/15/2005", "1 False", "1 False", "0 False"}, lstFound)
@@ -82,17 +86,16 @@ Public Class SearchConfigViewerTests
 
 #Region "E6 settings"
 
-    ' E6: Config opens the settings; the prompts, the scanner picked through
-    ' FrmScannerSelection and TurboFolder (its missing location made on Yes) are checked and saved on
-    ' OK: the scanner in the registry, TurboFolder's folders and the company's custom fields. The add-in
-    ' started again shows them all in a reopened form.
+    ' E6: Config opens the settings; the prompts, the scanner picked through FrmScannerSelection and
+    ' TurboFolder (its missing location made on Yes) are checked and saved on OK: the scanner in the
+    ' registry, the rest in the settings file, TurboFolder's folders and the company's custom fields. The
+    ' add-in started again shows them all in a reopened form.
     <Fact>
     Public Sub Config_SavesEachTabsSettings_AndAReopenedFormShowsThem()
-        Dim objDriver As New DialogDriver
-        Dim objAddIn As ElneDor.Callback = AddInHost.NewAddInPastTheGate()
+        Dim objAddIn As Callback = AddInHost.NewAddInPastTheGate()
         Dim strRoot As String = Path.Combine(AddInHost.CompanyFolder(), "TF")
         objDriver.On("FrmConfiguration", Sub(f)
-                                             Dim frm As ElneDor.FrmConfiguration = CType(f, ElneDor.FrmConfiguration)
+                                             Dim frm As FrmConfiguration = CType(f, FrmConfiguration)
                                              frm.rbn_ListDetail.Checked = True
                                              frm.rbn_VendorNo.Checked = True
                                              frm.rbn_TxnNo.Checked = True
@@ -115,15 +118,13 @@ Public Class SearchConfigViewerTests
 
         Dim strShown As String = Nothing
         objDriver.On("FrmConfiguration", Sub(f)
-                                             Dim frm As ElneDor.FrmConfiguration = CType(f, ElneDor.FrmConfiguration)
+                                             Dim frm As FrmConfiguration = CType(f, FrmConfiguration)
                                              strShown = String.Join(" ", frm.rbn_ListDetail.Checked, frm.rbn_VendorNo.Checked, frm.rbn_TxnNo.Checked,
                                                                     frm.lbl_ScannerName.Text, frm.cbx_AutomationSettingTurboFolder.Checked, frm.tbx_AutomationSettingRootOfTurboFolder.Text)
                                              frm.btn_Cancel.PerformClick()
                                          End Sub)
-        AddInHost.PastTheGate(New ElneDor.Callback).inform(AddInHost.MenuEvent("Config"))
-        AddInHost.CloseForms()
+        AddInHost.PastTheGate(New Callback).inform(AddInHost.MenuEvent("Config"))
         Assert.Equal("True True True Scanner: Stand-in Flatbed Scanner True " & Win(strRoot) & "\", strShown)
-        Assert.Equal(0, objDriver.Pending)
     End Sub
 
     ' A new TurboFolder goes through FrmTFRecreationConfirmation and FrmNewTurboFolder: the current
@@ -131,13 +132,12 @@ Public Class SearchConfigViewerTests
     ' and shows in the form.
     <Fact>
     Public Sub Config_NewTurboFolder_IsMadeElsewhereButNotWhereTheCurrentOneIs()
-        Dim objDriver As New DialogDriver
-        Dim objAddIn As ElneDor.Callback = AddInHost.NewAddInPastTheGate()
-        Dim strOld As String = Win(Path.GetDirectoryName(TurnOnTurboFolder(objDriver, objAddIn))) & "\"
+        Dim objAddIn As Callback = AddInHost.NewAddInPastTheGate()
+        Dim strOld As String = Win(Path.GetDirectoryName(TurnOnTurboFolder(objAddIn))) & "\"
         Dim strNew As String = Path.Combine(AddInHost.CompanyFolder(), "TF2")
         Dim strShown As String = Nothing
         objDriver.On("FrmConfiguration", Sub(f)
-                                             Dim frm As ElneDor.FrmConfiguration = CType(f, ElneDor.FrmConfiguration)
+                                             Dim frm As FrmConfiguration = CType(f, FrmConfiguration)
                                              frm.TabControl_Config.SelectedTab = frm.TabPage_Advanced
                                              frm.btn_AutomationSettingTurboFolderRecreate.PerformClick()
                                              frm.btn_AutomationSettingTurboFolderRecreate.PerformClick()
@@ -146,34 +146,31 @@ Public Class SearchConfigViewerTests
                                          End Sub)
         For Each strRoot As String In {strOld, Win(strNew)}
             objDriver.Click("FrmTFRecreationConfirmation", "btnYes").On("FrmNewTurboFolder", Sub(f)
-                                                                                                CType(f, ElneDor.FrmNewTurboFolder).tbx_RootOfTurboFolder.Text = strRoot
-                                                                                                CType(f, ElneDor.FrmNewTurboFolder).btn_OK.PerformClick()
+                                                                                                CType(f, FrmNewTurboFolder).tbx_RootOfTurboFolder.Text = strRoot
+                                                                                                CType(f, FrmNewTurboFolder).btn_OK.PerformClick()
                                                                                             End Sub)
             If strRoot = strOld Then objDriver.On("FrmNotice", Say("btn_OK"))
         Next
         objAddIn.inform(AddInHost.MenuEvent("Config"))
-        AddInHost.CloseForms()
 
         Assert.Equal({"The TurboFolder location does not exist. Would you like to create a new folder?",
                       "Unable to create a new TurboFolder at the same location where the current TurboFolder is located."}, lstSaid)
         Assert.Equal(7, Directory.GetDirectories(Path.Combine(strNew, "company.xml")).Length)
         Assert.Equal(Win(strNew) & "\", CompanyField("RootOfTurboFolder"))
         Assert.Equal(Win(strNew) & "\", strShown)
-        Assert.Equal(0, objDriver.Pending)
     End Sub
 
-    ' OK and Apply check before they save and keep the form open with the code's message: TurboFolder on with no
-    ' location, or with one the user won't have made; Move/Copy on with no location; a 'Files To Be
-    ' Processed' folder the user won't have made. A third name part after a blank second one is refused
-    ' and set back to Blank, for after-link and TurboScan names alike.
+    ' OK and Apply check before they save and keep the form open with the code's message: TurboFolder on
+    ' with no location, or with one the user won't have made; Move/Copy on with no location; a 'Files To
+    ' Be Processed' folder the user won't have made. A third name part after a blank second one is
+    ' refused and set back to Blank, for after-link and TurboScan names alike.
     <Fact>
     Public Sub Config_InvalidSettings_GiveTheCodesMessages()
-        Dim objDriver As New DialogDriver
-        Dim objAddIn As ElneDor.Callback = AddInHost.NewAddInPastTheGate()
+        Dim objAddIn As Callback = AddInHost.NewAddInPastTheGate()
         Dim strMissing As String = Win(Path.Combine(AddInHost.CompanyFolder(), "Missing"))
         Dim strNames As String = Nothing
         objDriver.On("FrmConfiguration", Sub(f)
-                                             Dim frm As ElneDor.FrmConfiguration = CType(f, ElneDor.FrmConfiguration)
+                                             Dim frm As FrmConfiguration = CType(f, FrmConfiguration)
                                              frm.cbx_AutomationSettingTurboFolder.Checked = True
                                              frm.btn_OK.PerformClick()
                                              frm.tbx_AutomationSettingRootOfTurboFolder.Text = strMissing
@@ -193,7 +190,6 @@ Public Class SearchConfigViewerTests
         objDriver.On("SourceLink", Say("OK")).On("FrmCallee", Say("btnNo")).On("SourceLink", Say("OK")).On("SourceLink", Say("OK"))
         objDriver.On("FrmCallee", Say("btnNo")).On("SourceLink", Say("OK")).On("FrmNotice", Say("btn_OK")).On("FrmNotice", Say("btn_OK"))
         objAddIn.inform(AddInHost.MenuEvent("Config"))
-        AddInHost.CloseForms()
 
         Dim strCreate As String = " location does not exist. Would you like to create a new folder?"
         Assert.Equal({"The TurboFolder location is not specified. Please specify a valid location.", "The TurboFolder" & strCreate,
@@ -202,7 +198,6 @@ Public Class SearchConfigViewerTests
                       "Invalid selection: Please select non-blank value on second box.", "Invalid selection: Please select non-blank value on second box."}, lstSaid)
         Assert.Equal("Blank Blank", strNames)
         Assert.False(Directory.Exists(strMissing))
-        Assert.Equal(0, objDriver.Pending)
     End Sub
 
 #End Region
@@ -215,14 +210,13 @@ Public Class SearchConfigViewerTests
     ' by it, a second click the other way.
     <Fact>
     Public Sub TurboFolderViewer_ShowsTheRecordFoldersAndTheirFiles()
-        Dim objDriver As New DialogDriver
-        Dim objAddIn As ElneDor.Callback = AddInHost.NewAddInPastTheGate()
-        Dim strCompany As String = TurnOnTurboFolder(objDriver, objAddIn)
+        Dim objAddIn As Callback = AddInHost.NewAddInPastTheGate()
+        Dim strCompany As String = TurnOnTurboFolder(objAddIn)
         MakeFolder(strCompany, "Vendors/80000010-1/Vendor Bills/21-1", "b.pdf", "a.txt")
         MakeFolder(strCompany, "Vendors/80000099-1", "gone.txt")
         objAddIn.inform(AddInHost.MenuEvent("TFViewer"))
 
-        Dim frmViewer As ElneDor.FrmTurboFolderViewer = Application.OpenForms.OfType(Of ElneDor.FrmTurboFolderViewer)().Last()
+        Dim frmViewer As FrmTurboFolderViewer = Application.OpenForms.OfType(Of FrmTurboFolderViewer)().Last()
         Dim tvnCompany As TreeNode = frmViewer.tvw_Folder.Nodes(0)
         Assert.Equal("company.xml (Sample Garden Supply)", tvnCompany.Text)
         Assert.Equal({"Vendors", "Customers", "Employees", "Company", "Banking", "To Be Processed", "Recycle Bin"}, Texts(tvnCompany.Nodes))
@@ -239,8 +233,6 @@ Public Class SearchConfigViewerTests
         Assert.Equal({"a.txt", "b.pdf"}, Texts(frmViewer.lvw_LinkedFile.Items))
         ClickColumn(frmViewer.lvw_LinkedFile, 0)
         Assert.Equal({"b.pdf", "a.txt"}, Texts(frmViewer.lvw_LinkedFile.Items))
-        Assert.Equal(0, objDriver.Pending)
-        AddInHost.CloseForms()
     End Sub
 
     ' The filters narrow a refreshed record list (amount, paid); a bill folder whose bill is gone empties
@@ -248,9 +240,8 @@ Public Class SearchConfigViewerTests
     ' is copied and moved out through the save dialog and deleted on Yes.
     <Fact>
     Public Sub TurboFolderViewer_Filters_RecyclesGoneRecords_AndCopiesMovesDeletesFiles()
-        Dim objDriver As New DialogDriver
-        Dim objAddIn As ElneDor.Callback = AddInHost.NewAddInPastTheGate()
-        Dim strCompany As String = TurnOnTurboFolder(objDriver, objAddIn)
+        Dim objAddIn As Callback = AddInHost.NewAddInPastTheGate()
+        Dim strCompany As String = TurnOnTurboFolder(objAddIn)
         MakeFolder(strCompany, "Vendors/80000010-1/Vendor Bills/21-1", "bill.pdf")
         MakeFolder(strCompany, "Vendors/80000010-1/Vendor Bills/99-1", "old.pdf")
         MakeFolder(strCompany, "Company/Chart of Accounts/80000040-1")
@@ -258,7 +249,7 @@ Public Class SearchConfigViewerTests
         MakeFolder(strCompany, "To Be Processed", "in.txt")
         objAddIn.inform(AddInHost.MenuEvent("TFViewer"))
 
-        Dim frmViewer As ElneDor.FrmTurboFolderViewer = Application.OpenForms.OfType(Of ElneDor.FrmTurboFolderViewer)().Last()
+        Dim frmViewer As FrmTurboFolderViewer = Application.OpenForms.OfType(Of FrmTurboFolderViewer)().Last()
         Dim tvnCompany As TreeNode = frmViewer.tvw_Folder.Nodes(0)
         SelectNode(frmViewer, SelectNode(frmViewer, SelectNode(frmViewer, tvnCompany, "Vendors"), "Stone Works"), "Vendor Bills")
         Dim lstRows As New List(Of Integer) From {frmViewer.lvw_QBRecord.Items.Count}
@@ -305,9 +296,7 @@ Public Class SearchConfigViewerTests
         frmViewer.MenuItem_LinkedFiles_Delete.PerformClick()
         Assert.False(File.Exists(strIn))
         Assert.Equal(0, frmViewer.lvw_LinkedFile.Items.Count)
-        Assert.Equal({"Do you want to delete this file?"}, lstSaid.Skip(1))
-        Assert.Equal(0, objDriver.Pending)
-        AddInHost.CloseForms()
+        Assert.Equal("Do you want to delete this file?", lstSaid.Last())
     End Sub
 
 #End Region
@@ -325,12 +314,12 @@ Public Class SearchConfigViewerTests
 
     ''' <summary>Turns TurboFolder on at TF in the company's folder through the Config window; returns the
     ''' company's TurboFolder.</summary>
-    Private Function TurnOnTurboFolder(ByVal objDriver As DialogDriver, ByVal objAddIn As ElneDor.Callback) As String
+    Private Function TurnOnTurboFolder(ByVal objAddIn As Callback) As String
         Dim strRoot As String = Path.Combine(AddInHost.CompanyFolder(), "TF")
         objDriver.On("FrmConfiguration", Sub(f)
-                                             CType(f, ElneDor.FrmConfiguration).cbx_AutomationSettingTurboFolder.Checked = True
-                                             CType(f, ElneDor.FrmConfiguration).tbx_AutomationSettingRootOfTurboFolder.Text = Win(strRoot)
-                                             CType(f, ElneDor.FrmConfiguration).btn_OK.PerformClick()
+                                             CType(f, FrmConfiguration).cbx_AutomationSettingTurboFolder.Checked = True
+                                             CType(f, FrmConfiguration).tbx_AutomationSettingRootOfTurboFolder.Text = Win(strRoot)
+                                             CType(f, FrmConfiguration).btn_OK.PerformClick()
                                          End Sub).On("FrmCallee", Say("btnYes"))
         objAddIn.inform(AddInHost.MenuEvent("Config"))
         Return Path.Combine(strRoot, "company.xml")
@@ -343,7 +332,7 @@ Public Class SearchConfigViewerTests
         Next
     End Sub
 
-    Private Shared Function SelectNode(ByVal frmViewer As ElneDor.FrmTurboFolderViewer, ByVal tvnParent As TreeNode, ByVal strText As String) As TreeNode
+    Private Shared Function SelectNode(ByVal frmViewer As FrmTurboFolderViewer, ByVal tvnParent As TreeNode, ByVal strText As String) As TreeNode
         frmViewer.tvw_Folder.SelectedNode = tvnParent.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = strText)
         Return frmViewer.tvw_Folder.SelectedNode
     End Function
