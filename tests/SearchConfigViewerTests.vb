@@ -86,10 +86,10 @@ Public Class SearchConfigViewerTests
 
 #Region "E6 settings"
 
-    ' E6: Config opens the settings; the prompts, the scanner picked through FrmScannerSelection and
-    ' TurboFolder (its missing location made on Yes) are checked and saved on OK: the scanner in the
-    ' registry, the rest in the settings file, TurboFolder's folders and the company's custom fields. The
-    ' add-in started again shows them all in a reopened form.
+    ' E6: Config opens the settings; the prompts, the scanner picked through FrmScannerSelection,
+    ' TurboFolder (its missing location made on Yes), after-link and scan options are checked and saved
+    ' on OK: the scanner in the registry, the rest in the settings file, TurboFolder's folders and the
+    ' company's custom fields. The add-in started again shows them all in a reopened form.
     <Fact>
     Public Sub Config_SavesEachTabsSettings_AndAReopenedFormShowsThem()
         Dim objAddIn As Callback = AddInHost.NewAddInPastTheGate()
@@ -102,6 +102,8 @@ Public Class SearchConfigViewerTests
                                              frm.btn_SelectSource.PerformClick()
                                              frm.cbx_AutomationSettingTurboFolder.Checked = True
                                              frm.tbx_AutomationSettingRootOfTurboFolder.Text = Win(strRoot)
+                                             frm.rbn_AfterLinkActionCopyTo.Checked = True
+                                             frm.cbb_AutoNameFileType.SelectedItem = "JPG"
                                              frm.btn_OK.PerformClick()
                                          End Sub)
         objDriver.Click("FrmScannerSelection", "btn_OK").On("FrmCallee", Say("btnYes"))
@@ -120,11 +122,12 @@ Public Class SearchConfigViewerTests
         objDriver.On("FrmConfiguration", Sub(f)
                                              Dim frm As FrmConfiguration = CType(f, FrmConfiguration)
                                              strShown = String.Join(" ", frm.rbn_ListDetail.Checked, frm.rbn_VendorNo.Checked, frm.rbn_TxnNo.Checked,
-                                                                    frm.lbl_ScannerName.Text, frm.cbx_AutomationSettingTurboFolder.Checked, frm.tbx_AutomationSettingRootOfTurboFolder.Text)
+                                                                    frm.lbl_ScannerName.Text, frm.cbx_AutomationSettingTurboFolder.Checked, frm.tbx_AutomationSettingRootOfTurboFolder.Text,
+                                                                    frm.rbn_AfterLinkActionCopyTo.Checked, frm.cbb_AutoNameFileType.Text)
                                              frm.btn_Cancel.PerformClick()
                                          End Sub)
         AddInHost.PastTheGate(New Callback).inform(AddInHost.MenuEvent("Config"))
-        Assert.Equal("True True True Scanner: Stand-in Flatbed Scanner True " & Win(strRoot) & "\", strShown)
+        Assert.Equal("True True True Scanner: Stand-in Flatbed Scanner True " & Win(strRoot) & "\ True JPG", strShown)
     End Sub
 
     ' A new TurboFolder goes through FrmTFRecreationConfirmation and FrmNewTurboFolder: the current
