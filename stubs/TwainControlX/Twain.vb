@@ -62,8 +62,8 @@ Namespace TwainControlX
 
         Public Sub Acquire()
             If Not Connected Then Throw New InvalidOperationException("No scanner source is selected.")
-            Dim intSheets As Integer = 1
-            Integer.TryParse(Environment.GetEnvironmentVariable("SCANNER_SHEETS"), intSheets)
+            Dim intSheets As Integer
+            If Not Integer.TryParse(Environment.GetEnvironmentVariable("SCANNER_SHEETS"), intSheets) Then intSheets = 1
             If Not KeepImages Then lstPages.Clear()
             For i As Integer = 1 To intSheets
                 Dim objPage As New Bitmap(850, 1100, PixelFormat.Format24bppRgb)
@@ -81,7 +81,10 @@ Namespace TwainControlX
             ElseIf strExt = ".tif" Or strExt = ".tiff" Then
                 SaveTIF(strFileName, lstPages.GetRange(0, 1))
             Else
-                lstPages(0).Save(strFileName, If(strExt = ".png", ImageFormat.Png, If(strExt = ".bmp", ImageFormat.Bmp, ImageFormat.Jpeg)))
+                ' Through a FileStream: libgdiplus opens file names itself, past MONO_IOMAP.
+                Using objFile As New IO.FileStream(strFileName, IO.FileMode.Create)
+                    lstPages(0).Save(objFile, If(strExt = ".png", ImageFormat.Png, If(strExt = ".bmp", ImageFormat.Bmp, ImageFormat.Jpeg)))
+                End Using
             End If
         End Sub
 

@@ -1,7 +1,7 @@
 ' Stand-in for Microsoft Word's automation objects: CreateObject("Word.Application") finds the
 ' class WordApplication by its ProgId. Word itself can't be had here, so a document is "opened"
-' by name and PrintOut hands the file to the system's print spooler (CUPS: `lp`), which prints it
-' on the default printer.
+' by name and PrintOut hands the file to the system's print spooler (CUPS: `lp`), which prints its
+' text on the default printer.
 Imports System.Runtime.InteropServices
 
 Namespace Microsoft.Office.Interop.Word
@@ -71,7 +71,8 @@ Namespace Microsoft.Office.Interop.Word
         End Sub
 
         Public Sub PrintOut(Optional ByVal Background As Object = Nothing, Optional ByVal Copies As Object = Nothing) Implements Document.PrintOut
-            Dim objLp As Process = Process.Start(New ProcessStartInfo("lp", "-n " & If(Copies, 1).ToString() & " """ & strFileName & """") With {.UseShellExecute = False})
+            ' lp is given the path as this system names it, and the document's text (CUPS has no Word filter).
+            Dim objLp As Process = Process.Start(New ProcessStartInfo("lp", "-o document-format=text/plain -n " & If(Copies, 1).ToString() & " """ & strFileName.Replace("\", "/") & """") With {.UseShellExecute = False})
             ' Background:=False waits until the spooler has the job.
             If Not CBool(If(Background, False)) Then objLp.WaitForExit()
             If objLp.HasExited AndAlso objLp.ExitCode <> 0 Then Throw New COMException("The document could not be printed.")
