@@ -20,7 +20,12 @@ Friend NotInheritable Class DialogDriver
     Private datLast As Date = Date.Now
     Private intMissed As Integer
 
+    Private Shared objCurrent As DialogDriver
+
     Friend Sub New()
+        ' One driver at a time: an earlier test's driver would cancel this test's dialogs at once.
+        If objCurrent IsNot Nothing Then objCurrent.Dispose()
+        objCurrent = Me
         objTimer.Start()
     End Sub
 
