@@ -19,6 +19,9 @@ Friend Module AddInHost
     Friend Function UseSubscribedQuickBooks() As String
         Dim strFile As String = TestHost.UseQuickBooks("15.0")
         Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\Personable\SourceLink").SetValue("Subscription Mode", "QuickBooks2005Mode")
+        ' Mono re-applies a window's auto-scaling each time it is shown, so the sizes the add-in remembers
+        ' (HKCU) grow at each close: every test starts from the defaults.
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Personable\SourceLink", False)
         TestHost.UseRegsvr32Log()
         Return strFile
     End Function

@@ -7,13 +7,9 @@ Imports Xunit
 ' $SCANNER_SHEETS a scan) and E18 print the summary and print all (CUPS's PDF printer: pages land in ~/PDF).
 Public Class ScanPrintTests
 
-    ''' <summary>Invoice 1001 open in the main window (Linked2005 from its window), past the licence gate (as
-    ''' AddInHost.NewAddInPastTheGate). Mono re-applies the window's auto-scaling at each show, so the width the
-    ''' add-in remembers (HKCU) grows at each close: the add-in starts from the remembered sizes' defaults.</summary>
+    ''' <summary>Invoice 1001 open in the main window (Linked2005 from its window), past the licence gate.</summary>
     Private Function OpenInvoice() As ElneDor.FrmMainWindow
-        AddInHost.UseSubscribedQuickBooks()
-        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Personable\SourceLink", False)
-        AddInHost.PastTheGate(New ElneDor.Callback).inform(AddInHost.MenuEvent("Linked2005", "<CurrentWindow><TxnTypeID><TxnType>Invoice</TxnType><TxnID>1A-1</TxnID></TxnTypeID></CurrentWindow>"))
+        AddInHost.NewAddInPastTheGate().inform(AddInHost.MenuEvent("Linked2005", "<CurrentWindow><TxnTypeID><TxnType>Invoice</TxnType><TxnID>1A-1</TxnID></TxnTypeID></CurrentWindow>"))
         Return Application.OpenForms.OfType(Of ElneDor.FrmMainWindow)().Single()
     End Function
 
