@@ -20,16 +20,16 @@ Friend Module AddInHost
         Dim strFile As String = TestHost.UseQuickBooks("15.0")
         ' The add-in's values are set under its own spelling of its key, and the key closed: Mono keeps each
         ' spelling's values apart in memory until they are written out (on Close, or seconds later), so the
-        ' add-in could miss them. Mono re-applies a window's auto-scaling each time it is shown, so the sizes
-        ' the add-in remembers (HKCU) grow at each close: every test starts from the defaults.
-        For Each objHive As Microsoft.Win32.RegistryKey In {Microsoft.Win32.Registry.LocalMachine, Microsoft.Win32.Registry.CurrentUser}
-            Using objKey As Microsoft.Win32.RegistryKey = objHive.CreateSubKey("Software\\Personable\\SourceLink")
-                For Each strName As String In objKey.GetValueNames()
-                    objKey.DeleteValue(strName)
-                Next
-                If objHive Is Microsoft.Win32.Registry.LocalMachine Then objKey.SetValue("Subscription Mode", "QuickBooks2005Mode")
-            End Using
-        Next
+        ' add-in could miss them (QuickBooks 2005 mode, an installation path).
+        Using objKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\\Personable\\SourceLink")
+            For Each strName As String In objKey.GetValueNames()
+                objKey.DeleteValue(strName)
+            Next
+            objKey.SetValue("Subscription Mode", "QuickBooks2005Mode")
+        End Using
+        ' Mono re-applies a window's auto-scaling each time it is shown, so the sizes the add-in remembers
+        ' (HKCU) grow at each close: every test starts from the defaults.
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Personable\SourceLink", False)
         TestHost.UseRegsvr32Log()
         Return strFile
     End Function
