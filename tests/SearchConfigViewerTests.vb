@@ -43,7 +43,7 @@ Public Class SearchConfigViewerTests
         objAddIn.inform(AddInHost.MenuEvent("Linked2004"))
 
         Dim frmMain As FrmMainWindow = Application.OpenForms.OfType(Of FrmMainWindow)().Single()
-        Assert.Equal("Abercrombie, Kristy:Family Room", frmMain.lbl_QBRecordMain.Text)
+        Assert.Equal("Abercrombie, Kristy:Family Room", CType(frmMain.Owner, FrmSLBase).GetQBRecordItem().GetEntityName())
         Assert.Equal("scan.pdf", frmMain.lvw_List.Items(0).SubItems(1).Text)
     End Sub
 
