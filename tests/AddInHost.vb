@@ -18,7 +18,18 @@ Friend Module AddInHost
     ''' registered through the regsvr32 stand-in; returns the fresh company file.</summary>
     Friend Function UseSubscribedQuickBooks() As String
         Dim strFile As String = TestHost.UseQuickBooks("15.0")
-        Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\Personable\SourceLink").SetValue("Subscription Mode", "QuickBooks2005Mode")
+        ' The add-in's values are set under its own spelling of its key, and the key closed: Mono keeps each
+        ' spelling's values apart in memory until they are written out (on Close, or seconds later), so the
+        ' add-in could miss them (QuickBooks 2005 mode, an installation path).
+        Using objKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\\Personable\\SourceLink")
+            For Each strName As String In objKey.GetValueNames()
+                objKey.DeleteValue(strName)
+            Next
+            objKey.SetValue("Subscription Mode", "QuickBooks2005Mode")
+        End Using
+        ' Mono re-applies a window's auto-scaling each time it is shown, so the sizes the add-in remembers
+        ' (HKCU) grow at each close: every test starts from the defaults.
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Personable\SourceLink", False)
         TestHost.UseRegsvr32Log()
         Return strFile
     End Function
