@@ -39,7 +39,7 @@ Public Class ScanPrintTests
     Private Shared Sub CloseDiscarding(ByVal objDriver As DialogDriver)
         objDriver.Click("FrmCallee", "Discard")
         AddInHost.CloseForms()
-        Assert.Equal(0, objDriver.Pending)
+        Assert.True(objDriver.Pending = 0, String.Join("|", objDriver.Seen))
     End Sub
 
     ''' <summary>When a notice window (FrmNotice or its kin) opens: keep its text in lstNotices and click OK.</summary>
@@ -58,9 +58,9 @@ Public Class ScanPrintTests
 
     ''' <summary>The PDFs the printer wrote since strBefore, oldest job first, once CUPS has no job left (cups-pdf
     ''' writes them after the jobs are queued).</summary>
-    Private Shared Function PrintedSince(ByVal strBefore() As String) As String()
+    Private Shared Function PrintedSince(ByVal strBefore() As String, Optional ByVal intAtLeast As Integer = 0) As String()
         For i As Integer = 1 To 600
-            If Run("lpstat", "-o") = "" Then Exit For
+            If Run("lpstat", "-o") = "" AndAlso Printed().Except(strBefore).Count() >= intAtLeast Then Exit For
             Threading.Thread.Sleep(100)
         Next
         Return Printed().Except(strBefore).OrderBy(Function(f) CInt(Text.RegularExpressions.Regex.Match(f, "job_(\d+)").Groups(1).Value)).Select(Function(f) Path.GetFileName(f)).ToArray()
@@ -78,6 +78,11 @@ Public Class ScanPrintTests
         For Each strFile As String In strFiles
             Dim strPath As String = Path.Combine(AddInHost.CompanyFolder(), strFile)
             If strFile.StartsWith("gone") Then
+            ElseIf strFile.EndsWith(".pdf") Then
+                Using objPdf As New PdfSharp.Pdf.PdfDocument()
+                    objPdf.AddPage()
+                    objPdf.Save(strPath)
+                End Using
             ElseIf strFile.EndsWith(".png") Then
                 Using objImage As New Drawing.Bitmap(300, 200)
                     objImage.Save(strPath)
@@ -120,7 +125,8 @@ Public Class ScanPrintTests
 
     ' TurboFolder naming and saving: the page goes into the company's To Be Processed folder under the record's
     ' name, in the image type set (JPG), a second scan numbered on. Without that folder: the message, then the
-    ' save dialog with the name; cancelled, nothing is linked.
+    ' save dialog with the name; cancelled, nothing is linked. A page that can't be written (a folder stands
+    ' under its name): the code's notice, and the scan's steps in log.txt.
     <Fact>
     Public Sub ScanIn_TurboFolder_SavesInToBeProcessedOrSaysTheFolderIsMissing()
         Dim objDriver As New DialogDriver
@@ -141,6 +147,15 @@ Public Class ScanPrintTests
         objDriver.Click("SourceLink", "OK").Click("Save the image as...", "Cancel")
         ScanIn(frmMain, 1)
         Assert.Equal({"SourceLink: To Be Processed Location is not a valid. Please check the location at the Configuration.", "Save the image as...: "}, objDriver.Seen)
+        Assert.Equal(2, Links(frmMain).Length)
+
+        Directory.CreateDirectory(Path.Combine(strToBeProcessed, "Mar0105.Invoice1001.$1250.Link3.JPG"))
+        ElneDor.Callback.strInstallPath = AddInHost.CompanyFolder() & "/"
+        Dim lstNotices As New List(Of String)
+        AnswerNotice(objDriver, "FrmSmallNotice", lstNotices)
+        ScanIn(frmMain, 1)
+        Assert.Equal({"Unexpected error has occurred. [FMW-221]"}, lstNotices)
+        Assert.Contains("(Mar0105.Invoice1001.$1250.Link3.JPG)", File.ReadAllText(Path.Combine(AddInHost.CompanyFolder(), "log.txt")))
         Assert.Equal(2, Links(frmMain).Length)
         CloseDiscarding(objDriver)
     End Sub
@@ -228,12 +243,10 @@ Public Class ScanPrintTests
     End Sub
 
     ' Files that can't be printed (gone, or of a type not printed) are listed: Abort prints nothing, Continue
-    ' prints the others. PDFs and spreadsheets go to the shell's "print" verb, which Mono doesn't have: each
-    ' ends with its print-error notice and the batch goes on.
+    ' prints the others: PDFs and spreadsheets through the print spooler (Mono's shell has no "print" verb).
     <Fact>
     Public Sub PrintAll_FilesThatCantBePrinted_AbortOrContinue()
         Dim objDriver As New DialogDriver
-        Dim lstNotices As New List(Of String)
         Dim frmMain As ElneDor.FrmMainWindow = OpenInvoiceWith("plan.png", "gone.png", "photos.zip", "quote.pdf", "rates.csv")
         Dim strBefore() As String = Printed()
         Dim strListed() As String = Nothing
@@ -243,12 +256,12 @@ Public Class ScanPrintTests
         Assert.Empty(PrintedSince(strBefore))
 
         objDriver.Click("FrmDefaultPrinterWarning", "Continue").Click("FrmInvalidFileDialog", "Continue")
-        AnswerNotice(AnswerNotice(objDriver, "FrmNotice", lstNotices), "FrmNotice", lstNotices)
         frmMain.menuItem_File_Print_PrintALL.PerformClick()
         CloseDiscarding(objDriver)
-        Assert.Equal(2, PrintedSince(strBefore).Length)
-        Assert.Equal({"[MFP-251]", "[MFP-231]"}, lstNotices.Select(Function(n) n.Split(CChar(vbCr))(0)))
-        Assert.All(lstNotices, Sub(n) Assert.Contains("Access denied", n))
+        Dim strPrinted() As String = PrintedSince(strBefore, 4)
+        Assert.Equal(4, strPrinted.Length)
+        Assert.Single(strPrinted, Function(f) f.StartsWith("quote.pdf"))
+        Assert.Single(strPrinted, Function(f) f.StartsWith("rates.csv"))
     End Sub
 
     ' Abort in the default-printer warning prints nothing; Abort in the progress window stops the batch before

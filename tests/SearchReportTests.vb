@@ -301,7 +301,8 @@ Public Class SearchReportTests
         Assert.StartsWith("Invoice 1001", File.ReadAllText(Callback.strInstallPath & "Invoice.txt"))
     End Sub
 
-    ''' <summary>A record with no text to attach is said so and mailed with its files; a missing file fails the mail.</summary>
+    ''' <summary>A record with no text to attach is said so and mailed with its files; a missing file fails the mail; no file
+    ''' selected, no mail, and the code's notice.</summary>
     <Fact>
     Public Sub Email_OfARecordWithoutText_OrOfAMissingFile()
         Dim frmMain As FrmMainWindow = ShowRecord("Check", "24-1")
@@ -316,6 +317,12 @@ Public Class SearchReportTests
         frmMain.lvw_List.Items(0).Selected = True
         frmMain.MenuItem_Context_Email_WithoutRecord.PerformClick()
         Assert.StartsWith("[FMW-301]", lstSeen.Single())
+        Assert.Single(Mails())
+
+        lstSeen = Notice("FrmNotice")
+        frmMain.lvw_List.SelectedItems.Clear()
+        frmMain.MenuItem_Context_Email_WithRecord.PerformClick()
+        Assert.Contains("Linked files are not verified.", lstSeen.Single())
         Assert.Single(Mails())
     End Sub
 

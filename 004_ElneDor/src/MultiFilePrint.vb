@@ -154,6 +154,11 @@ Partial Public Class MultiFilePrint
             startinfo.WindowStyle = ProcessWindowStyle.Hidden
             startinfo.FileName = filename
             startinfo.UseShellExecute = True
+            ' Mono's shell execute has no "print" verb: on Unix the print spooler (lp) prints the
+            ' file on the default printer.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                startinfo = New ProcessStartInfo("lp", """" & filename.Replace("\", "/") & """")
+            End If
             Process.Start(startinfo)
         Catch E As Exception
             ShowNoticeWindow("[MFP-231]" & vbCrLf & _
@@ -212,6 +217,11 @@ Partial Public Class MultiFilePrint
             startinfo.WindowStyle = ProcessWindowStyle.Hidden
             startinfo.FileName = filename
             startinfo.UseShellExecute = True
+            ' Mono's shell execute has no "print" verb: on Unix the print spooler (lp) prints the
+            ' file on the default printer.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                startinfo = New ProcessStartInfo("lp", """" & filename.Replace("\", "/") & """")
+            End If
             Process.Start(startinfo)
         Catch E As Exception
             ShowNoticeWindow("[MFP-251]" & vbCrLf & _
