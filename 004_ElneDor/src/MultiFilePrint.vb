@@ -149,17 +149,7 @@ Partial Public Class MultiFilePrint
         Try
             ' Spreadsheets go to the shell "print" verb, like PDFs, so the program registered for
             ' the file prints it.
-            Dim startinfo As New ProcessStartInfo()
-            startinfo.Verb = "print"
-            startinfo.WindowStyle = ProcessWindowStyle.Hidden
-            startinfo.FileName = filename
-            startinfo.UseShellExecute = True
-            ' Mono's shell execute has no "print" verb: on Unix the print spooler (lp) prints the
-            ' file on the default printer.
-            If Environment.OSVersion.Platform = PlatformID.Unix Then
-                startinfo = New ProcessStartInfo("lp", """" & filename.Replace("\", "/") & """")
-            End If
-            Process.Start(startinfo)
+            ShellPrint(filename)
         Catch E As Exception
             ShowNoticeWindow("[MFP-231]" & vbCrLf & _
                              "Excel Print Error: " & E.Message & vbCrLf & _
@@ -209,26 +199,30 @@ Partial Public Class MultiFilePrint
 
     Private Sub PrintPDF(ByVal filename As String)
         Try
-            ' Uses the shell "print" verb, so whatever program is registered for the file
-            ' prints it. Process.Start does not wait, so a PDF may still be printing after the
-            ' batch ends.
-            Dim startinfo As New ProcessStartInfo()
-            startinfo.Verb = "print"
-            startinfo.WindowStyle = ProcessWindowStyle.Hidden
-            startinfo.FileName = filename
-            startinfo.UseShellExecute = True
-            ' Mono's shell execute has no "print" verb: on Unix the print spooler (lp) prints the
-            ' file on the default printer.
-            If Environment.OSVersion.Platform = PlatformID.Unix Then
-                startinfo = New ProcessStartInfo("lp", """" & filename.Replace("\", "/") & """")
-            End If
-            Process.Start(startinfo)
+            ShellPrint(filename)
         Catch E As Exception
             ShowNoticeWindow("[MFP-251]" & vbCrLf & _
                              "PDF Print Error: " & E.Message & vbCrLf & _
                              "The file " & filename & " cannot be printed.", _
                              "Print Error")
         End Try
+    End Sub
+
+    Private Sub ShellPrint(ByVal filename As String)
+        ' Uses the shell "print" verb, so whatever program is registered for the file
+        ' prints it. Process.Start does not wait, so a file may still be printing after the
+        ' batch ends.
+        Dim startinfo As New ProcessStartInfo()
+        startinfo.Verb = "print"
+        startinfo.WindowStyle = ProcessWindowStyle.Hidden
+        startinfo.FileName = filename
+        startinfo.UseShellExecute = True
+        ' Mono's shell execute has no "print" verb: on Unix the print spooler (lp) prints the
+        ' file on the default printer.
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            startinfo = New ProcessStartInfo("lp", """" & filename.Replace("\", "/") & """")
+        End If
+        Process.Start(startinfo)
     End Sub
 
     Private Sub CheckInvalidExt()
