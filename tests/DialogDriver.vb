@@ -39,6 +39,16 @@ Friend NotInheritable Class DialogDriver
         Return [On](strForm, Sub(f) CType(FindControl(f, strButton), Button).PerformClick())
     End Function
 
+    ''' <summary>The next notice (FrmNotice or its kin) of type strNotice: its text goes into the list, and OK closes it.</summary>
+    Friend Function Notice(ByVal strNotice As String) As List(Of String)
+        Dim lstSeen As New List(Of String)
+        [On](strNotice, Sub(f)
+                            lstSeen.Add(CType(f, ElneDor.FrmNotice).Label.Text)
+                            CType(f, ElneDor.FrmNotice).btn_OK.PerformClick()
+                        End Sub)
+        Return lstSeen
+    End Function
+
     Friend ReadOnly Property Pending As Integer
         Get
             Return queSteps.Count + intMissed

@@ -39,16 +39,8 @@ Public Class ScanPrintTests
     Private Shared Sub CloseDiscarding(ByVal objDriver As DialogDriver)
         objDriver.Click("FrmCallee", "Discard")
         AddInHost.CloseForms()
-        Assert.True(objDriver.Pending = 0, String.Join("|", objDriver.Seen))
+        Assert.Equal(0, objDriver.Pending)
     End Sub
-
-    ''' <summary>When a notice window (FrmNotice or its kin) opens: keep its text in lstNotices and click OK.</summary>
-    Private Shared Function AnswerNotice(ByVal objDriver As DialogDriver, ByVal strForm As String, ByVal lstNotices As List(Of String)) As DialogDriver
-        Return objDriver.On(strForm, Sub(f)
-                                         lstNotices.Add(CType(f, ElneDor.FrmNotice).Label.Text)
-                                         CType(DialogDriver.FindControl(f, "OK"), Button).PerformClick()
-                                     End Sub)
-    End Function
 
     Private Shared ReadOnly strPdfDir As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
 
@@ -151,8 +143,7 @@ Public Class ScanPrintTests
 
         Directory.CreateDirectory(Path.Combine(strToBeProcessed, "Mar0105.Invoice1001.$1250.Link3.JPG"))
         ElneDor.Callback.strInstallPath = AddInHost.CompanyFolder() & "/"
-        Dim lstNotices As New List(Of String)
-        AnswerNotice(objDriver, "FrmSmallNotice", lstNotices)
+        Dim lstNotices As List(Of String) = objDriver.Notice("FrmSmallNotice")
         ScanIn(frmMain, 1)
         Assert.Equal({"Unexpected error has occurred. [FMW-221]"}, lstNotices)
         Assert.Contains("(Mar0105.Invoice1001.$1250.Link3.JPG)", File.ReadAllText(Path.Combine(AddInHost.CompanyFolder(), "log.txt")))
@@ -193,11 +184,10 @@ Public Class ScanPrintTests
     <Fact>
     Public Sub ScanIn_NoPageOrNoScannerChosen_LinksNothing()
         Dim objDriver As New DialogDriver
-        Dim lstNotices As New List(Of String)
         Dim frmMain As ElneDor.FrmMainWindow = OpenInvoice()
         ScanIn(frmMain, 0)
         Assert.Empty(objDriver.Seen)
-        AnswerNotice(objDriver, "FrmSmallNotice", lstNotices)
+        Dim lstNotices As List(Of String) = objDriver.Notice("FrmSmallNotice")
         Base(frmMain).GetGeminiConfig().ResetTwainDriver()
         GetType(ElneDor.FrmMainWindow).GetMethod("AcquireAndAddLink", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frmMain, Nothing)
         Assert.Equal({"Scanner is not properly configured or busy."}, lstNotices)

@@ -70,16 +70,6 @@ Public Class SearchReportTests
         Return objList.Items.Cast(Of Object).Select(Function(o) o.ToString()).ToArray()
     End Function
 
-    ''' <summary>The next notice of type strNotice: its text goes into the list, and OK closes it.</summary>
-    Private Function Notice(ByVal strNotice As String) As List(Of String)
-        Dim lstSeen As New List(Of String)
-        objDriver.[On](strNotice, Sub(f)
-                                      lstSeen.Add(CType(f, FrmNotice).Label.Text)
-                                      CType(f, FrmNotice).btn_OK.PerformClick()
-                                  End Sub)
-        Return lstSeen
-    End Function
-
     ''' <summary>Searches FrmEntityItemSearch for strName and hands the first match back.</summary>
     Private Shared Sub Pick(ByVal frmFind As FrmEntityItemSearch, ByVal strName As String, ByVal strOption As String)
         frmFind.tbx_Name.Text = strName
@@ -243,9 +233,9 @@ Public Class SearchReportTests
     <Fact>
     Public Sub Search_WithoutCriterionOrMatch_GivesTheNotices()
         Dim frmSearch As FrmTxnListSearch = ShowSearch()
-        Dim lstSeen As List(Of String) = Notice("FrmSmallNotice")
+        Dim lstSeen As List(Of String) = objDriver.Notice("FrmSmallNotice")
         frmSearch.btn_TxnSearch.PerformClick()
-        Dim lstNoMatch As List(Of String) = Notice("FrmSmallNotice")
+        Dim lstNoMatch As List(Of String) = objDriver.Notice("FrmSmallNotice")
         SearchInvoices("ZZZ")
         Assert.Equal({"Please enter search object.", "No match found in QuickBooks."}, lstSeen.Concat(lstNoMatch))
         Assert.False(frmSearch.btn_Select.Enabled Or frmSearch.btn_ShowReport.Enabled Or frmSearch.btn_PrintALL.Enabled)
@@ -253,7 +243,7 @@ Public Class SearchReportTests
         frmSearch.cbx_QBRecord.SelectedItem = QBWorkHelper.QBRecordType.Customer
         frmSearch.cbx_ListBalance.Checked = True
         frmSearch.tbx_ListBalance.Text = "abc"
-        lstSeen = Notice("FrmSmallNotice")
+        lstSeen = objDriver.Notice("FrmSmallNotice")
         frmSearch.btn_ListSearch.PerformClick()
         Assert.Equal({"Please enter valid amount in Balance."}, lstSeen)
     End Sub
@@ -306,20 +296,20 @@ Public Class SearchReportTests
     <Fact>
     Public Sub Email_OfARecordWithoutText_OrOfAMissingFile()
         Dim frmMain As FrmMainWindow = ShowRecord("Check", "24-1")
-        Dim lstSeen As List(Of String) = Notice("FrmNotice")
+        Dim lstSeen As List(Of String) = objDriver.Notice("FrmNotice")
         frmMain.menuItem_File_EmailAllWithRecord.PerformClick()
         Assert.StartsWith("Record not supported", lstSeen.Single())
         Assert.Equal(Path.GetFileName(LinkedFile("a")) & " " & Path.GetFileName(LinkedFile("b")), Mails().Single())
 
         Dim strA As String = LinkedFile("a")
         File.Delete(strA)
-        lstSeen = Notice("FrmNotice")
+        lstSeen = objDriver.Notice("FrmNotice")
         frmMain.lvw_List.Items(0).Selected = True
         frmMain.MenuItem_Context_Email_WithoutRecord.PerformClick()
         Assert.StartsWith("[FMW-301]", lstSeen.Single())
         Assert.Single(Mails())
 
-        lstSeen = Notice("FrmNotice")
+        lstSeen = objDriver.Notice("FrmNotice")
         frmMain.lvw_List.SelectedItems.Clear()
         frmMain.MenuItem_Context_Email_WithRecord.PerformClick()
         Assert.Contains("Linked files are not verified.", lstSeen.Single())
