@@ -26,11 +26,12 @@ Public Class LinkTests
     End Sub
 
     ' E2: Linked2005 shows the record open in QuickBooks with its lines and its linked files, each with its
-    ' icon (a missing file greyed); a record without links shows an empty list, and no record the blank window.
+    ' icon (a missing file greyed), by its name also where the path is "/"-separated; a record without links
+    ' shows an empty list, and no record the blank window.
     <Fact>
     Public Sub Linked2005_ShowsTheOpenRecordAndItsLinkedFiles()
         Files("a.pdf")
-        Store("InvoiceRet", "C|2|" & strFolder & "a.pdf", "E|2|" & strFolder & "gone.doc")
+        Store("InvoiceRet", "C|2|" & strFolder.Replace("\", "/") & "a.pdf", "E|2|" & strFolder.Replace("\", "/") & "gone.doc")
         Assert.Equal({"Invoice", "Abercrombie, Kristy:Family Room", "Invoice #: 1001", "Date: 03/01/2005", "2/10", "a.pdf [icon]", "gone.doc [grey]"}, Shown(Open("Linked2005", INVOICE)))
         For Each strCase As String() In {({"List", "Customer", "80000001-1", "Abercrombie, Kristy"}), ({"List", "Vendor", "80000010-1", "Stone Works"}),
                                         ({"List", "ItemService", "80000050-1", "Design"}), ({"Txn", "Check", "24-1", "Owner Draw"})}
@@ -226,10 +227,13 @@ Public Class LinkTests
     End Sub
 
     ' E12 rests on: with TurboFolder on, a save moves or copies the linked files into the record's own folder
-    ' of the TurboFolder tree, and a link removed from there goes to its Recycle Bin.
+    ' of the TurboFolder tree under their own names (one picked from another folder too), and a link
+    ' removed from there goes to its Recycle Bin.
     <Fact>
     Public Sub Save_TurboFolder_MovesOrCopiesIntoTheRecordsFolder()
         Files("a.pdf", "b.txt")
+        Dim strOther As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "files-" & Guid.NewGuid().ToString("N"))).FullName
+        File.WriteAllText(Path.Combine(strOther, "c.txt"), "c.txt")
         Dim objWindow As Form = Open("Linked2005", Window("List", "Vendor", "80000010-1"))
         Dim objTree As Object = Activator.CreateInstance(GetType(ElneDor.Callback).Assembly.GetType("ElneDor.TurboFolderHelper"))
         objTree.RootOfTurboFolder = strFolder & "TF"
@@ -239,19 +243,20 @@ Public Class LinkTests
         objConfig.EnableTurboFolder = True
         objConfig.RootOfTurboFolder = strFolder & "TF"
         AddFiles(objWindow, "a.pdf")
+        AddFiles(objWindow, Path.Combine(strOther, "c.txt"))
         Menu(objWindow, "Save and New")
         objConfig.AfterLinkMethod = 2 ' CopyTo
         objWindow = Open("Linked2005", Window("List", "Vendor", "80000010-1"))
         AddFiles(objWindow, "b.txt")
         Menu(objWindow, "Save and New")
         Dim strRecordFolder As String = "TF\company.xml\Vendors\80000010-1\"
-        Assert.Equal({"LinkedFile01=C|2|" & strRecordFolder & "a.pdf", "LinkedFile02=E|2|" & strRecordFolder & "b.txt"}, Stored("VendorRet"))
+        Assert.Equal({"LinkedFile01=C|3|" & strRecordFolder & "a.pdf", "LinkedFile02=C|3|" & strRecordFolder & "c.txt", "LinkedFile03=E|3|" & strRecordFolder & "b.txt"}, Stored("VendorRet"))
         objWindow = Open("Linked2005", Window("List", "Vendor", "80000010-1"))
         CType(DialogDriver.FindControl(objWindow, "lvw_List"), ListView).Items(0).Selected = True
         objDriver.Click("FrmCallee", "btnYes")
         Menu(objWindow, "Remove Link")
         Menu(objWindow, "Save and New")
-        Assert.Equal({"TF\company.xml\Recycle Bin\a.pdf", strRecordFolder & "b.txt", "b.txt", "company.xml"},
+        Assert.Equal({"TF\company.xml\Recycle Bin\a.pdf", strRecordFolder & "b.txt", strRecordFolder & "c.txt", "b.txt", "company.xml"},
                      Directory.GetFiles(AddInHost.CompanyFolder(), "*", SearchOption.AllDirectories).Select(Function(s) s.Substring(AddInHost.CompanyFolder().Length + 1).Replace("/", "\")).Where(Function(s) Not s.EndsWith(".dat")).OrderBy(Function(s) s, StringComparer.Ordinal))
         Assert.Equal(0, objDriver.Pending)
     End Sub

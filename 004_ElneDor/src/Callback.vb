@@ -1207,7 +1207,7 @@ Public Class Callback
     ''' absolute value of the name's hash and a backslash.
     ''' </summary>
     Private Sub ReadCompanyFilePathAndName(ByVal strFullPath As String)
-        Dim strFilePathInfo() As String = strFullPath.Split("\"c)
+        Dim strFilePathInfo() As String = strFullPath.Split("\"c, "/"c)
         strCompanyFileName = strFilePathInfo(strFilePathInfo.Length - 1)
         ' The extension test is case-insensitive through ToUpper; any other extension stays part
         ' of the name.
@@ -1322,7 +1322,7 @@ Public Class Callback
                     Dim strFiles() As String = Directory.GetFiles(strOldMyNotePath)
                     Dim iIndex As Integer
                     For iIndex = 0 To strFiles.Length - 1
-                        Dim strFileInfo() As String = strFiles(iIndex).Split("\"c)
+                        Dim strFileInfo() As String = strFiles(iIndex).Split("\"c, "/"c)
                         Dim strNewFilePath As String = strNewMyNotePath & strFileInfo(strFileInfo.Length - 1)
                         ' The target folder was created empty just above, so the moved names
                         ' cannot collide there.

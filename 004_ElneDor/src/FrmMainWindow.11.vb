@@ -213,9 +213,9 @@ Partial Friend Class FrmMainWindow
             For i = 0 To objLFiles.GetNumberOfRemovedItems() - 1
                 If objLFiles.GetRemovedFileFullPath(i).StartsWith(strPath) Then
                     If File.Exists(objLFiles.GetRemovedFileFullPath(i)) Then
-                        ' The file name is the text after the last backslash, for example
+                        ' The file name is the text after the last backslash (or slash), for example
                         ' "C:\TF\Inv\a.pdf" gives "a.pdf".
-                        Dim strFileName() As String = objLFiles.GetRemovedFileFullPath(i).Split("\"c)
+                        Dim strFileName() As String = objLFiles.GetRemovedFileFullPath(i).Split("\"c, "/"c)
                         Dim strActualFileName As String = strFileName(strFileName.Length - 1)
                         Dim strActualNewFileName As String = FileManager.ReceiveTheAlternateFileName(CType(objTurboFolder.GetRecycleBinPath(), String), strActualFileName)
                         ' Removed files under the record's folder are moved into the recycle-bin

@@ -101,7 +101,7 @@ Partial Friend Class FrmMainWindow
                             lstTemp.ImageIndex = intIconIndex
                             Dim strItem As String = strShortPath
                             Dim strItemList As String()
-                            strItemList = strItem.Split("\"c)
+                            strItemList = strItem.Split("\"c, "/"c)
                             Dim strShortenSubItem As String = strItemList(strItemList.Length - 1)
                             lstTemp.SubItems.Add(GetAdjustedShortString(strShortenSubItem, lvw_List, lvw_List.Width - 24))
                             lstTemp.ForeColor = Color.Black
@@ -125,7 +125,7 @@ Partial Friend Class FrmMainWindow
                             lstTemp.ImageIndex = intIconIndex
                             Dim strItem As String = strPath
                             Dim strItemList As String()
-                            strItemList = strItem.Split("\"c)
+                            strItemList = strItem.Split("\"c, "/"c)
                             ' Folder paths are expected to end with a backslash, so the last split
                             ' element is empty and the folder name is second to last, e.g.
                             ' "C:\Docs\Tax\" gives {"C:","Docs","Tax",""} and shows "Tax".

@@ -377,7 +377,7 @@ Partial Public Class FrmTurboFolderViewer
                                 If System.IO.Directory.Exists(strCurrentActFolderPath) Then
                                     Dim strDirs As String()
 
-                                    strDirs = strCurrentActFolderPath.Split("\")
+                                    strDirs = strCurrentActFolderPath.Split("\"c, "/"c)
 
                                     If strDirs.Length > 4 Then 'root folder, company, customer, customer.job, estimate folder, file
 
@@ -522,7 +522,7 @@ Partial Public Class FrmTurboFolderViewer
                                 If System.IO.Directory.Exists(strCurrentActFolderPath) Then
                                     Dim strDirs As String()
 
-                                    strDirs = strCurrentActFolderPath.Split("\")
+                                    strDirs = strCurrentActFolderPath.Split("\"c, "/"c)
 
                                     If strDirs.Length > 4 Then 'root folder, company, customer, customer.job, estimate folder, file
 
@@ -648,7 +648,7 @@ Partial Public Class FrmTurboFolderViewer
                                 If System.IO.Directory.Exists(strCurrentActFolderPath) Then
                                     Dim strDirs As String()
 
-                                    strDirs = strCurrentActFolderPath.Split("\")
+                                    strDirs = strCurrentActFolderPath.Split("\"c, "/"c)
 
                                     If strDirs.Length > 4 Then 'root folder, company, customer, customer.job, estimate folder, file
 
@@ -767,7 +767,7 @@ Partial Public Class FrmTurboFolderViewer
                                 If System.IO.Directory.Exists(strCurrentActFolderPath) Then
                                     Dim strDirs As String()
 
-                                    strDirs = strCurrentActFolderPath.Split("\")
+                                    strDirs = strCurrentActFolderPath.Split("\"c, "/"c)
 
                                     If strDirs.Length > 4 Then 'root folder, company, customer, customer.job, estimate folder, file
 
@@ -883,7 +883,7 @@ Partial Public Class FrmTurboFolderViewer
                                 If System.IO.Directory.Exists(strCurrentActFolderPath) Then
                                     Dim strDirs As String()
 
-                                    strDirs = strCurrentActFolderPath.Split("\")
+                                    strDirs = strCurrentActFolderPath.Split("\"c, "/"c)
 
                                     If strDirs.Length > 4 Then 'root folder, company, customer, customer.job, estimate folder, file
 
@@ -1040,7 +1040,7 @@ Partial Public Class FrmTurboFolderViewer
                                 If System.IO.Directory.Exists(strCurrentActFolderPath) Then
                                     Dim strDirs As String()
 
-                                    strDirs = strCurrentActFolderPath.Split("\")
+                                    strDirs = strCurrentActFolderPath.Split("\"c, "/"c)
 
                                     If strDirs.Length > 4 Then 'root folder, company, customer, customer.job, estimate folder, file
 
@@ -1527,7 +1527,7 @@ Partial Public Class FrmTurboFolderViewer
                                 If System.IO.Directory.Exists(strCurrentActFolderPath) Then
                                     Dim strDirs As String()
 
-                                    strDirs = strCurrentActFolderPath.Split("\")
+                                    strDirs = strCurrentActFolderPath.Split("\"c, "/"c)
 
                                     If strDirs.Length > 4 Then 'root folder, company, customer, customer.job, estimate folder, file
 
@@ -1653,7 +1653,7 @@ Partial Public Class FrmTurboFolderViewer
                                 If System.IO.Directory.Exists(strCurrentActFolderPath) Then
                                     Dim strDirs As String()
 
-                                    strDirs = strCurrentActFolderPath.Split("\")
+                                    strDirs = strCurrentActFolderPath.Split("\"c, "/"c)
 
                                     If strDirs.Length > 4 Then 'root folder, company, customer, customer.job, estimate folder, file
 
@@ -1770,7 +1770,7 @@ Partial Public Class FrmTurboFolderViewer
                                 If System.IO.Directory.Exists(strCurrentActFolderPath) Then
                                     Dim strDirs As String()
 
-                                    strDirs = strCurrentActFolderPath.Split("\")
+                                    strDirs = strCurrentActFolderPath.Split("\"c, "/"c)
 
                                     If strDirs.Length > 4 Then 'root folder, company, customer, customer.job, estimate folder, file
 
@@ -1902,7 +1902,7 @@ Partial Public Class FrmTurboFolderViewer
                                 If System.IO.Directory.Exists(strCurrentActFolderPath) Then
                                     Dim strDirs As String()
 
-                                    strDirs = strCurrentActFolderPath.Split("\")
+                                    strDirs = strCurrentActFolderPath.Split("\"c, "/"c)
 
                                     If strDirs.Length > 4 Then 'root folder, company, customer, customer.job, estimate folder, file
                                         Dim strCustomerID As String
@@ -2058,7 +2058,7 @@ Partial Public Class FrmTurboFolderViewer
                                 If System.IO.Directory.Exists(strCurrentActFolderPath) Then
                                     Dim strDirs As String()
 
-                                    strDirs = strCurrentActFolderPath.Split("\")
+                                    strDirs = strCurrentActFolderPath.Split("\"c, "/"c)
 
                                     If strDirs.Length > 4 Then 'root folder, company, customer, customer.job, estimate folder, file
 
@@ -2177,7 +2177,7 @@ Partial Public Class FrmTurboFolderViewer
                                 If System.IO.Directory.Exists(strCurrentActFolderPath) Then
                                     Dim strDirs As String()
 
-                                    strDirs = strCurrentActFolderPath.Split("\")
+                                    strDirs = strCurrentActFolderPath.Split("\"c, "/"c)
 
                                     If strDirs.Length > 4 Then 'root folder, company, customer, customer.job, estimate folder, file
 
@@ -3269,7 +3269,7 @@ Partial Public Class FrmTurboFolderViewer
                                     Dim strDirs As String()
                                     Dim strListIDCache As String
 
-                                    strDirs = strCurrentActFolderPath.Split("\")
+                                    strDirs = strCurrentActFolderPath.Split("\"c, "/"c)
 
                                     If strDirs.Length > 4 Then 'root folder, company, customer, customer.job, estimate folder, file
 
@@ -3404,7 +3404,7 @@ Partial Public Class FrmTurboFolderViewer
                                     Dim strDirs As String()
                                     Dim strListIDCache As String
 
-                                    strDirs = strCurrentActFolderPath.Split("\")
+                                    strDirs = strCurrentActFolderPath.Split("\"c, "/"c)
 
                                     If strDirs.Length > 4 Then 'root folder, company, customer, customer.job, estimate folder, file
 
@@ -3532,7 +3532,7 @@ Partial Public Class FrmTurboFolderViewer
                                     Dim strDirs As String()
                                     Dim strListIDCache As String
 
-                                    strDirs = strCurrentActFolderPath.Split("\")
+                                    strDirs = strCurrentActFolderPath.Split("\"c, "/"c)
 
                                     If strDirs.Length > 4 Then 'root folder, company, customer, customer.job, estimate folder, file
 
@@ -3652,7 +3652,7 @@ Partial Public Class FrmTurboFolderViewer
                                     Dim strDirs As String()
                                     Dim strListIDCache As String
 
-                                    strDirs = strCurrentActFolderPath.Split("\")
+                                    strDirs = strCurrentActFolderPath.Split("\"c, "/"c)
 
                                     If strDirs.Length > 4 Then 'root folder, company, customer, customer.job, estimate folder, file
 
@@ -3775,7 +3775,7 @@ Partial Public Class FrmTurboFolderViewer
                                     Dim strDirs As String()
                                     Dim strListIDCache As String
 
-                                    strDirs = strCurrentActFolderPath.Split("\")
+                                    strDirs = strCurrentActFolderPath.Split("\"c, "/"c)
 
                                     If strDirs.Length > 4 Then 'root folder, company, customer, customer.job, estimate folder, file
 

@@ -33,9 +33,9 @@ Partial Public Class FrmTurboFolderViewer
                 Dim strDirectories() As String = Directory.GetDirectories(strPrevLocation)
 
                 For intCounter = 0 To strFiles.Length - 1
-                    ' The last piece after splitting on "\" is the name, for example
+                    ' The last piece after splitting on "\" (or "/") is the name, for example
                     ' "C:\TF\123\scan.pdf" gives "scan.pdf".
-                    Dim strSplitFileName() As String = strFiles(intCounter).Split("\")
+                    Dim strSplitFileName() As String = strFiles(intCounter).Split("\"c, "/"c)
                     Dim strFileName As String = strSplitFileName(strSplitFileName.Length - 1)
                     ' strPrevLocation is joined directly with the name, so it must end with a
                     ' backslash. No alternate name is taken here, so a name already present in the
@@ -44,7 +44,7 @@ Partial Public Class FrmTurboFolderViewer
                 Next
 
                 For intCounter = 0 To strDirectories.Length - 1
-                    Dim strSplitDirectoryName() As String = strDirectories(intCounter).Split("\")
+                    Dim strSplitDirectoryName() As String = strDirectories(intCounter).Split("\"c, "/"c)
                     Dim strDirectoryName As String = strSplitDirectoryName(strSplitDirectoryName.Length - 1)
                     Directory.Move(strPrevLocation & strDirectoryName, objTFHelper.GetRecycleBinPath + strDirectoryName)
                 Next

@@ -306,7 +306,7 @@ Friend Class ListOfLinkedItems
             'Remove file name
             If GetItemType(intIndex) = LinkType.Folder Then
                 'Removing one level of Folder only
-                strFolderPathInArray = CType(Me.objArrListOfLinkedItems.Item(intIndex), LinkedItemInfo).GetFullPath().Split(New Char() {"\"c})
+                strFolderPathInArray = CType(Me.objArrListOfLinkedItems.Item(intIndex), LinkedItemInfo).GetFullPath().Split(New Char() {"\"c, "/"c})
                 tempFolderPath = ""
                 For i = 0 To strFolderPathInArray.Length - 3
                     tempFolderPath = tempFolderPath & strFolderPathInArray(i) & "\"
@@ -316,7 +316,7 @@ Friend Class ListOfLinkedItems
 
             ElseIf GetItemType(intIndex) = LinkType.File Then
 
-                Dim strFilePathInArray() As String = CType(Me.objArrListOfLinkedItems.Item(intIndex), LinkedItemInfo).GetFullPath().Split(New Char() {"\"c})
+                Dim strFilePathInArray() As String = CType(Me.objArrListOfLinkedItems.Item(intIndex), LinkedItemInfo).GetFullPath().Split(New Char() {"\"c, "/"c})
                 Dim tempStr As String = ""
                 ' "C:\A\f.txt" splits into 3 parts. Looping to Length - 2 gives "C:\A\" with a
                 ' trailing backslash. A path with no backslash gives "".
@@ -343,8 +343,8 @@ Friend Class ListOfLinkedItems
 
         Else
 
-            Dim strFilePathInArray() As String = CType(Me.objArrListOfLinkedItems.Item(intIndex), LinkedItemInfo).GetFullPath().Split(New Char() {"\"c})
-            ' This returns the text after the last backslash. For a folder path that ends in "\",
+            Dim strFilePathInArray() As String = CType(Me.objArrListOfLinkedItems.Item(intIndex), LinkedItemInfo).GetFullPath().Split(New Char() {"\"c, "/"c})
+            ' This returns the text after the last backslash (or slash). For a folder path that ends in "\",
             ' it is an empty string.
             GetFileName = strFilePathInArray(strFilePathInArray.Length - 1)
 
@@ -358,7 +358,7 @@ Friend Class ListOfLinkedItems
 
         Else
 
-            Dim strFolderPathInArray() As String = CType(Me.objArrListOfLinkedItems.Item(intIndex), LinkedItemInfo).GetFullPath().Split(New Char() {"\"c})
+            Dim strFolderPathInArray() As String = CType(Me.objArrListOfLinkedItems.Item(intIndex), LinkedItemInfo).GetFullPath().Split(New Char() {"\"c, "/"c})
             ' This returns the second-last segment. "C:\A\B\" gives "B", and the file "C:\A\f.txt"
             ' gives its parent "A". A path with no backslash has only one part, so this index is
             ' -1 and it throws.
@@ -377,7 +377,7 @@ Friend Class ListOfLinkedItems
 
         Else
 
-            Dim strFilePathInArray() As String = CType(Me.objArrListOfLinkedItems.Item(intIndex), LinkedItemInfo).GetFullPath().Split(New Char() {"\"c})
+            Dim strFilePathInArray() As String = CType(Me.objArrListOfLinkedItems.Item(intIndex), LinkedItemInfo).GetFullPath().Split(New Char() {"\"c, "/"c})
             Dim i As Integer
             Dim tempStr As String = strFilePathInArray(strFilePathInArray.Length - 1)
 
