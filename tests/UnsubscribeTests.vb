@@ -6,12 +6,12 @@ Imports Xunit
 Public Class UnsubscribeTests
 
     ' U1: after 002_Subscribe subscribed the add-in, Main takes the three subscriptions off and resets the
-    ' mode to None.
+    ' mode to None, with no message.
     <Fact>
     Public Sub Main_TakesTheSubscriptionsOff()
         Dim strFile As String = TestHost.UseQuickBooks("15.0")
         TestHost.RunProgram("Subscribe.exe")
-        Assert.DoesNotContain("already", TestHost.RunProgram("Unsubscribe.exe"))
+        Assert.Equal("", TestHost.RunProgram("Unsubscribe.exe").Trim())
         Assert.DoesNotContain("SubscriptionRet", File.ReadAllText(strFile))
         Assert.Equal("None", TestHost.SubscriptionMode())
     End Sub

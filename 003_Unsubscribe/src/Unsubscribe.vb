@@ -77,7 +77,7 @@ Module Unsubscribe
             responseXMLStr = responseMsgSet.ToXMLString()
         End If
 
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(responseMsgSet)
+        If System.Runtime.InteropServices.Marshal.IsComObject(responseMsgSet) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(responseMsgSet)
 
         Exit Sub
 
