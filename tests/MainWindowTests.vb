@@ -1,6 +1,7 @@
 Imports System.IO
 Imports System.Linq
 Imports System.Xml.Linq
+Imports System.Reflection
 Imports ElneDor
 Imports Microsoft.Win32
 Imports Xunit
@@ -115,7 +116,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub OpenItem_TheShellOpensTheFile_AMissingOneGivesTheNotice_AndItsProperties()
         Using objDriver As New DialogDriver
-            Dim strOpened As String = UseOpener()
+            Dim strOpened As String = TestHost.UseOpener()
             Dim objMain As FrmMainWindow = Open(NewAddIn(), Txn("1A-1"), "docs\a.txt", "old\a.txt")
             Pick(objMain.lvw_List, 0)
             objMain.MenuItem_Context_OpenItem.PerformClick()
@@ -170,15 +171,19 @@ Public Class MainWindowTests
     <Fact>
     Public Sub AboutHelpAndAlwaysOnTop()
         Using objDriver As New DialogDriver
-            Dim strOpened As String = UseOpener()
+            Dim strOpened As String = TestHost.UseOpener()
             Dim strInstall As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "install-" & Guid.NewGuid().ToString("N"))).FullName
             File.WriteAllText(Path.Combine(strInstall, "SourceLinkHelp.chm"), "help")
             Dim objMain As FrmMainWindow = Open(NewAddIn(strInstall.Replace("/", "\") & "\"), Txn("1A-1"))
             objDriver.On("FrmAbout", Sub(f)
                                          lstSaid.AddRange({CType(f, FrmAbout).lbl_GeminiVersion.Text, CType(f, FrmAbout).lbl_SystemID.Text, f.TopMost.ToString()})
+                                         Dim llbEmail As LinkLabel = CType(f, FrmAbout).llb_Email
+                                         GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(llbEmail, {New LinkLabelLinkClickedEventArgs(llbEmail.Links(0))})
                                          CType(f, FrmAbout).btn_Close.PerformClick()
                                      End Sub)
             objMain.menuItem_Help_AboutGemini.PerformClick()
+            Assert.Equal("mailto:support@vendor.example", TestHost.WaitForLine(strOpened))
+            File.Delete(strOpened)
             objMain.menuItem_Help_GeminiHelp.PerformClick()
             Assert.Equal(Path.Combine(strInstall, "SourceLinkHelp.chm"), TestHost.WaitForLine(strOpened))
             File.Delete(Path.Combine(strInstall, "SourceLinkHelp.chm"))
@@ -339,7 +344,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub OpenItem_FoldersAndMappedFiles()
         Using objDriver As New DialogDriver
-            Dim strOpened As String = UseOpener()
+            Dim strOpened As String = TestHost.UseOpener()
             Dim objMain As FrmMainWindow = Open(NewAddIn(), Txn("1A-1"), "docs\", "old\", "old\a.txt")
             Base(objMain).SetFilePathMappingCondition(Mapping("\old\a", "\docs\a"))
             Pick(objMain.lvw_List, 0)
@@ -504,15 +509,6 @@ Public Class MainWindowTests
         objSearch.btn_TxnSearch.PerformClick()
         objSearch.btn_Select.PerformClick()
     End Sub
-
-    ''' <summary>The desktop's opener stand-in on PATH with a fresh log of what it opened.</summary>
-    Private Shared Function UseOpener() As String
-        Dim strStub As String = Path.Combine(TestHost.strRoot, "stubs", "xdg-open")
-        If Not Environment.GetEnvironmentVariable("PATH").StartsWith(strStub) Then Environment.SetEnvironmentVariable("PATH", strStub & ":" & Environment.GetEnvironmentVariable("PATH"))
-        Dim strLog As String = Path.Combine(Path.GetTempPath(), "xdg-open-" & Guid.NewGuid().ToString("N") & ".log")
-        Environment.SetEnvironmentVariable("XDG_OPEN_LOG", strLog)
-        Return strLog
-    End Function
 
 #End Region
 

@@ -51,20 +51,22 @@ Public Class MelveRoTests
     End Sub
 
     ' M2: no trial uses are left here, so Continue Trial is disabled; Buy hands the purchase page to
-    ' the shell, which has no browser here, and the code reports that in its message.
+    ' the desktop's opener.
     <Fact>
     Public Sub TrialDialog_NoUsesLeft_BuyOpensThePurchasePage()
         Dim strNotice As String = Nothing
         Dim bolTrial As Boolean = True
+        Dim strOpened As String = TestHost.UseOpener()
         Using d As New DialogDriver()
             d.On("ActivationMain", Sub(f)
                                        strNotice = CType(f, ActivationMain).lbl_DemoCounterNotice.Text
                                        bolTrial = CType(f, ActivationMain).btn_ContinueDemo.Enabled
                                        CType(f, ActivationMain).btn_Buy.PerformClick()
                                    End Sub)
-            d.Click("MelveRo", "OK").Click("ActivationMain", "Exit")
+            d.Click("ActivationMain", "Exit")
             Assert.Equal(DialogResult.Cancel, New ActivationMain("Desktop").ShowDialog())
-            Assert.StartsWith("MelveRo: Error: System.ComponentModel.Win32Exception", d.Seen(1))
+            Assert.Equal(0, d.Pending)
+            Assert.Equal("http://www.vendor.example/sourcelink/purchase2.asp", TestHost.WaitForLine(strOpened))
         End Using
         Assert.Equal("Your trial period has ended." & vbCrLf & "Please purchase and/or activate this software.", strNotice)
         Assert.False(bolTrial)

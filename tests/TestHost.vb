@@ -69,6 +69,15 @@ Friend Module TestHost
         Return strLog
     End Function
 
+    ''' <summary>The desktop's opener stand-in on PATH with a fresh log of what it opened.</summary>
+    Friend Function UseOpener() As String
+        Dim strStub As String = Path.Combine(strRoot, "stubs", "xdg-open")
+        If Not Environment.GetEnvironmentVariable("PATH").StartsWith(strStub) Then Environment.SetEnvironmentVariable("PATH", strStub & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Dim strLog As String = Path.Combine(Path.GetTempPath(), "xdg-open-" & Guid.NewGuid().ToString("N") & ".log")
+        Environment.SetEnvironmentVariable("XDG_OPEN_LOG", strLog)
+        Return strLog
+    End Function
+
     ''' <summary>The first line of a file another process writes, or Nothing after ten seconds.</summary>
     Friend Function WaitForLine(ByVal strFile As String) As String
         For i As Integer = 1 To 100

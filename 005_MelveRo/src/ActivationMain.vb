@@ -69,7 +69,12 @@ Public Class ActivationMain
     ''' </summary>
     Private Sub OpenDocument(ByVal DocName As String)
         Try
-            Process.Start(DocName)
+            ' Mono's shell execute opens no document: on Unix the desktop's opener (xdg-open) does.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                Process.Start("xdg-open", """" & DocName & """")
+            Else
+                Process.Start(DocName)
+            End If
         Catch ex As Exception
             MsgBox("Error: " & ex.ToString)
         End Try
