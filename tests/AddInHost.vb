@@ -30,7 +30,7 @@ Friend Module AddInHost
         ' Mono re-applies a window's auto-scaling each time it is shown, so the sizes the add-in remembers
         ' (HKCU) grow at each close: every test starts from the defaults.
         Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Personable\SourceLink", False)
-        TestHost.UseRegsvr32Log()
+        TestHost.UseStubLog("regsvr32", "REGSVR32_LOG")
         Return strFile
     End Function
 

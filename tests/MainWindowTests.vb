@@ -116,7 +116,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub OpenItem_TheShellOpensTheFile_AMissingOneGivesTheNotice_AndItsProperties()
         Using objDriver As New DialogDriver
-            Dim strOpened As String = TestHost.UseOpener()
+            Dim strOpened As String = TestHost.UseStubLog("xdg-open", "XDG_OPEN_LOG")
             Dim objMain As FrmMainWindow = Open(NewAddIn(), Txn("1A-1"), "docs\a.txt", "old\a.txt")
             Pick(objMain.lvw_List, 0)
             objMain.MenuItem_Context_OpenItem.PerformClick()
@@ -171,7 +171,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub AboutHelpAndAlwaysOnTop()
         Using objDriver As New DialogDriver
-            Dim strOpened As String = TestHost.UseOpener()
+            Dim strOpened As String = TestHost.UseStubLog("xdg-open", "XDG_OPEN_LOG")
             Dim strInstall As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "install-" & Guid.NewGuid().ToString("N"))).FullName
             File.WriteAllText(Path.Combine(strInstall, "SourceLinkHelp.chm"), "help")
             Dim objMain As FrmMainWindow = Open(NewAddIn(strInstall.Replace("/", "\") & "\"), Txn("1A-1"))
@@ -344,7 +344,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub OpenItem_FoldersAndMappedFiles()
         Using objDriver As New DialogDriver
-            Dim strOpened As String = TestHost.UseOpener()
+            Dim strOpened As String = TestHost.UseStubLog("xdg-open", "XDG_OPEN_LOG")
             Dim objMain As FrmMainWindow = Open(NewAddIn(), Txn("1A-1"), "docs\", "old\", "old\a.txt")
             Base(objMain).SetFilePathMappingCondition(Mapping("\old\a", "\docs\a"))
             Pick(objMain.lvw_List, 0)

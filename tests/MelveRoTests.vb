@@ -56,7 +56,7 @@ Public Class MelveRoTests
     Public Sub TrialDialog_NoUsesLeft_BuyOpensThePurchasePage()
         Dim strNotice As String = Nothing
         Dim bolTrial As Boolean = True
-        Dim strOpened As String = TestHost.UseOpener()
+        Dim strOpened As String = TestHost.UseStubLog("xdg-open", "XDG_OPEN_LOG")
         Using d As New DialogDriver()
             d.On("ActivationMain", Sub(f)
                                        strNotice = CType(f, ActivationMain).lbl_DemoCounterNotice.Text

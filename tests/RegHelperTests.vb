@@ -7,7 +7,7 @@ Public Class RegHelperTests
     ' records what it was asked to register.
     <Fact>
     Public Sub Main_RegistersTheScannerControlSilently()
-        Dim strLog As String = TestHost.UseRegsvr32Log()
+        Dim strLog As String = TestHost.UseStubLog("regsvr32", "REGSVR32_LOG")
         RegHelper.RegHelper.Main()
         Assert.Equal("TwainControlX.ocx /s", TestHost.WaitForLine(strLog))
     End Sub

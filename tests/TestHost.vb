@@ -59,22 +59,13 @@ Friend Module TestHost
         Return strDir
     End Function
 
-    ''' <summary>Puts the regsvr32 stand-in on PATH and gives it a fresh log file.</summary>
-    Friend Function UseRegsvr32Log() As String
-        Dim strStub As String = Path.Combine(strRoot, "stubs", "regsvr32")
+    ''' <summary>Puts the stand-in stubs/strStub (regsvr32, xdg-open) on PATH and gives it a fresh log file, named in strVariable.</summary>
+    Friend Function UseStubLog(ByVal strStub As String, ByVal strVariable As String) As String
+        Dim strFolder As String = Path.Combine(strRoot, "stubs", strStub)
         Dim strPath As String = Environment.GetEnvironmentVariable("PATH")
-        If Not strPath.StartsWith(strStub) Then Environment.SetEnvironmentVariable("PATH", strStub & ":" & strPath)
-        Dim strLog As String = Path.Combine(Path.GetTempPath(), "regsvr32-" & Guid.NewGuid().ToString("N") & ".log")
-        Environment.SetEnvironmentVariable("REGSVR32_LOG", strLog)
-        Return strLog
-    End Function
-
-    ''' <summary>The desktop's opener stand-in on PATH with a fresh log of what it opened.</summary>
-    Friend Function UseOpener() As String
-        Dim strStub As String = Path.Combine(strRoot, "stubs", "xdg-open")
-        If Not Environment.GetEnvironmentVariable("PATH").StartsWith(strStub) Then Environment.SetEnvironmentVariable("PATH", strStub & ":" & Environment.GetEnvironmentVariable("PATH"))
-        Dim strLog As String = Path.Combine(Path.GetTempPath(), "xdg-open-" & Guid.NewGuid().ToString("N") & ".log")
-        Environment.SetEnvironmentVariable("XDG_OPEN_LOG", strLog)
+        If Not strPath.StartsWith(strFolder) Then Environment.SetEnvironmentVariable("PATH", strFolder & ":" & strPath)
+        Dim strLog As String = Path.Combine(Path.GetTempPath(), strStub & "-" & Guid.NewGuid().ToString("N") & ".log")
+        Environment.SetEnvironmentVariable(strVariable, strLog)
         Return strLog
     End Function
 
