@@ -40,8 +40,7 @@ Partial Friend Class FrmAbout
     Private Sub llb_Email_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llb_Email.LinkClicked
         Try
             ' Starting a URL or mailto target opens the registered browser or mail client.
-            Dim sInfo As New ProcessStartInfo(e.Link.LinkData.ToString)
-            FileManager.LaunchShell(sInfo.FileName)
+            FileManager.LaunchShell(e.Link.LinkData.ToString)
         Catch ex As ApplicationException
             ShowNoticeWindow("Default Email Client is not properly set.")
         Catch ex2 As Exception
@@ -51,8 +50,7 @@ Partial Friend Class FrmAbout
 
     Private Sub llb_Web_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llb_Web.LinkClicked
         Try
-            Dim sInfo As New ProcessStartInfo(e.Link.LinkData.ToString)
-            FileManager.LaunchShell(sInfo.FileName)
+            FileManager.LaunchShell(e.Link.LinkData.ToString)
         Catch ex As ApplicationException
             ShowNoticeWindow("Default Web Browser is not properly set.")
         Catch ex2 As Exception
