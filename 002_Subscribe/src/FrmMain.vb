@@ -35,6 +35,9 @@ Public Class FrmMain
     ''' </summary>
     Private bolAllowServer As Boolean = True
 
+    '' Set when the subscription request fails
+    Private bolSubscribeFailed As Boolean = False
+
 #End Region
 
     ''' <summary>
@@ -214,7 +217,7 @@ Public Class FrmMain
             ' null-reference error that lands here and is passed over quietly. Both flags then
             ' stay False, and Flow reports that QuickBooks is not installed. A version key
             ' that cannot be opened also ends the scan here, keeping the flags found so far.
-            If ex.Message.Substring(0, 39) = "Object reference not set to an instance" Then
+            If TypeOf ex Is NullReferenceException Then
 
             Else
                 MsgBox("Unexpected error: " & ex.Message & vbCrLf & _
@@ -346,9 +349,13 @@ Public Class FrmMain
             Dim response As IResponse
             response = subMsgRet.ResponseList.GetAt(0)
             If Not response.StatusCode = 0 Then
+                bolSubscribeFailed = True
+                Environment.ExitCode = -1
                 MsgBox("Unexpected Error: " & vbCrLf & "Please reinstall the " & strAppName & vbCrLf & response.StatusMessage)
             End If
         Catch ex As Exception
+            bolSubscribeFailed = True
+            Environment.ExitCode = -1
             If bolConnected Then
                 mySessionManager.CloseConnection()
             End If
@@ -682,6 +689,10 @@ Public Class FrmMain
     Private Sub UpdateRegistry(ByVal intVersion As Short)
 
         Dim SLSubKey As RegistryKey
+
+        If bolSubscribeFailed Then
+            Return
+        End If
 
         Try
             ' The QB 2005 & 2004 subscription mode is saved in the SourceLink registry.
