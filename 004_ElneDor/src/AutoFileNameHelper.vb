@@ -189,7 +189,7 @@ Friend Module AutoFileNameHelper
     ''' </summary>
     Private Function GetTimeString(ByVal objDate As Date) As String
         If objDate.Hour > 11 Then
-            Return GetTwoDigitString(objDate.Hour - 12) & GetTwoDigitString(objDate.Minute) & "PM"
+            Return GetTwoDigitString(If(objDate.Hour > 12, objDate.Hour - 12, objDate.Hour)) & GetTwoDigitString(objDate.Minute) & "PM"
         Else
             Return GetTwoDigitString(objDate.Hour) & GetTwoDigitString(objDate.Minute) & "AM"
         End If
