@@ -750,8 +750,7 @@ Public Class Callback
 
             ' Still True only when the failure happened before the session was closed above.
             If bolQBConnection = True Then
-                objQBSessionManager.EndSession()
-                objQBSessionManager.CloseConnection()
+                CloseQBSessionAfterError(objQBSessionManager)
             End If
         End Try
 
@@ -838,21 +837,19 @@ Public Class Callback
             objQBSessionManager.CloseConnection()
             bolQBConnection = False
 
-            Dim objResponse1 As IResponse = objQBMsgSetResponse.ResponseList.GetAt(1)
-            Dim objResponse2 As IResponse = objQBMsgSetResponse.ResponseList.GetAt(2)
+            Dim strStatusCodes As String = ""
 
-            If objResponse1.StatusCode = 0 And objResponse2.StatusCode = 0 Then
+            If bolAllResponsesSucceeded(objQBMsgSetResponse, strStatusCodes) = True Then
                 Return True
             Else
                 ShowNoticeWindow("Unexpected error has occurred." & vbNewLine & _
-                                 "Error code: " & objResponse1.StatusCode.ToString & ", " & objResponse2.StatusCode.ToString)
+                                 "Error code: " & strStatusCodes)
                 Return False
             End If
 
         Catch ex As Exception
             ShowNoticeWindow("Unexpected error has occurred:" & vbNewLine & ex.Message, "Warning [CB-311]")
-            objQBSessionManager.EndSession()
-            objQBSessionManager.CloseConnection()
+            CloseQBSessionAfterError(objQBSessionManager)
         End Try
 
         Return False
@@ -915,19 +912,18 @@ Public Class Callback
             objQBSessionManager.CloseConnection()
             bolQBConnection = False
 
-            Dim objResponse As IResponse = objQBMsgSetResponse.ResponseList.GetAt(0)
-            If objResponse.StatusCode = 0 Then
+            Dim strStatusCodes As String = ""
+            If bolAllResponsesSucceeded(objQBMsgSetResponse, strStatusCodes) = True Then
                 Return True
             Else
                 ShowNoticeWindow("Unexpected error has occurred." & vbNewLine & _
-                                 "Error code: " & objResponse.StatusCode.ToString)
+                                 "Error code: " & strStatusCodes)
                 Return False
             End If
 
         Catch ex As Exception
             ShowNoticeWindow("Unexpected error has occurred:" & vbNewLine & ex.Message, "Warning [CB-316]")
-            objQBSessionManager.EndSession()
-            objQBSessionManager.CloseConnection()
+            CloseQBSessionAfterError(objQBSessionManager)
         End Try
 
         Return False
@@ -969,7 +965,7 @@ Public Class Callback
             bolQBConnection = False
 
             Dim objResponse1 As IResponse = objQBMsgSetResponse.ResponseList.GetAt(0)
-            Dim objResponse2 As IResponse = objQBMsgSetResponse.ResponseList.GetAt(0)
+            Dim objResponse2 As IResponse = objQBMsgSetResponse.ResponseList.GetAt(1)
 
             If objResponse1.StatusCode = 0 And objResponse2.StatusCode = 0 Then
                 Return True
@@ -981,8 +977,7 @@ Public Class Callback
 
         Catch ex As Exception
             ShowNoticeWindow("Unexpected error has occurred:" & vbNewLine & ex.Message, "Warning [CB-]")
-            objQBSessionManager.EndSession()
-            objQBSessionManager.CloseConnection()
+            CloseQBSessionAfterError(objQBSessionManager)
         End Try
 
         Return False
@@ -1022,23 +1017,21 @@ Public Class Callback
             Dim objQBMsgSetResponse As IMsgSetResponse = objQBSessionManager.DoRequests(objMsgSetRequest)
 
             Dim objResponse As IResponse = objQBMsgSetResponse.ResponseList.GetAt(0)
+            Dim objResponse2 As IResponse = objQBMsgSetResponse.ResponseList.GetAt(1)
 
             objQBSessionManager.EndSession()
             objQBSessionManager.CloseConnection()
             bolQBConnection = False
 
-            If objResponse.StatusCode = 0 Then
+            If objResponse.StatusCode = 0 And objResponse2.StatusCode = 0 Then
                 Return True
             Else
-                ShowNoticeWindow("Unexpected error has occurred." & vbNewLine & "Error Code: " & objResponse.StatusCode.ToString)
+                ShowNoticeWindow("Unexpected error has occurred." & vbNewLine & "Error Code: " & objResponse.StatusCode.ToString & ", " & objResponse2.StatusCode.ToString)
                 Return False
             End If
 
         Catch ex As Exception
-            If bolQBConnection = True Then
-                objQBSessionManager.EndSession()
-                objQBSessionManager.CloseConnection()
-            End If
+            CloseQBSessionAfterError(objQBSessionManager)
             ShowNoticeWindow("Unexpected error has occurred:" & vbNewLine & ex.Message, "Warning [CB-]")
             Return False
         End Try
@@ -1104,10 +1097,7 @@ Public Class Callback
             End If
 
         Catch ex As Exception
-            If bolQBConnection = True Then
-                objQBSessionManager.EndSession()
-                objQBSessionManager.CloseConnection()
-            End If
+            CloseQBSessionAfterError(objQBSessionManager)
             ShowNoticeWindow("Unexpected error has occurred:" & vbNewLine & ex.Message, "Warning [CB-321]")
             Return False
         End Try
@@ -1154,13 +1144,43 @@ Public Class Callback
             End If
 
         Catch ex As Exception
-            If bolQBConnection = True Then
-                objQBSessionManager.EndSession()
-                objQBSessionManager.CloseConnection()
-            End If
+            CloseQBSessionAfterError(objQBSessionManager)
             ShowNoticeWindow("Unexpected error has occurred:" & vbNewLine & ex.Message, "Warning [CB-326]")
             Return False
         End Try
+    End Function
+
+    ''' <summary>
+    ''' Ends the session and closes the connection while ignoring errors from either call, so a
+    ''' half-opened session still gets its connection closed.
+    ''' </summary>
+    Private Sub CloseQBSessionAfterError(ByVal objQBSessionManager As QBSessionManager)
+        If bolQBConnection = False OrElse objQBSessionManager Is Nothing Then Exit Sub
+        Try
+            objQBSessionManager.EndSession()
+        Catch ex As Exception
+        End Try
+        Try
+            objQBSessionManager.CloseConnection()
+        Catch ex As Exception
+        End Try
+        bolQBConnection = False
+    End Sub
+
+    ''' <summary>
+    ''' True when every response in the set has status 0; the codes are returned comma-separated.
+    ''' </summary>
+    Private Function bolAllResponsesSucceeded(ByVal objQBMsgSetResponse As IMsgSetResponse, ByRef strStatusCodes As String) As Boolean
+        Dim bolSucceeded As Boolean = True
+        Dim iIndex As Integer
+        strStatusCodes = ""
+        For iIndex = 0 To objQBMsgSetResponse.ResponseList.Count - 1
+            Dim objResponse As IResponse = objQBMsgSetResponse.ResponseList.GetAt(iIndex)
+            If objResponse.StatusCode <> 0 Then bolSucceeded = False
+            If iIndex > 0 Then strStatusCodes = strStatusCodes & ", "
+            strStatusCodes = strStatusCodes & objResponse.StatusCode.ToString
+        Next iIndex
+        Return bolSucceeded
     End Function
 
     ''' <summary>
