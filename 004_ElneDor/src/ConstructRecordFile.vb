@@ -163,7 +163,7 @@ Public Class ConstructRecordFile
 
                 If strDesc <> "" Then
                     intCount = 0
-                    MsgBox("Add desc lines")
+                    System.Diagnostics.Debug.WriteLine("Add desc lines")
 
                     For k = 0 To INT_DESC_START - 1 Step 1
                         strCustADD = strCustADD & " "
