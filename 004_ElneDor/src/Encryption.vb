@@ -16,7 +16,11 @@ Module Encryption
         Dim myDES As DESCryptoServiceProvider  'Create an instance of DESCryptoServiceProvider object to generate a new (random)key.
         myDES = DES.Create()  'Use the Create method to create an instance of an implementation of the System.Security.Cryptography.DES algorithm.
 
-        Return System.Text.Encoding.ASCII.GetString(myDES.Key)  ' Return the key to hand it over to the upper layer
+        Dim keyBytes() As Byte = myDES.Key
+        For i As Integer = 0 To keyBytes.Length - 1
+            keyBytes(i) = CByte(keyBytes(i) And &H7F)
+        Next
+        Return System.Text.Encoding.ASCII.GetString(keyBytes)  ' Return the key to hand it over to the upper layer
     End Function
 
     Public Function EncryptFileStep1(ByVal sOutputFilename As String, ByVal sKey As String) As Security.Cryptography.CryptoStream
@@ -26,10 +30,15 @@ Module Encryption
         Dim myDES As DESCryptoServiceProvider  'Create an instance of DESCryptoServiceProvider object to encrypt the data.
         myDES = New DESCryptoServiceProvider
 
-        myDES.Key = System.Text.Encoding.ASCII.GetBytes(sKey)   ' Set the secret key for the DES algorithm.
-        myDES.IV = System.Text.Encoding.ASCII.GetBytes(sKey)    ' Set the initialization vector for the DES algorithm.
-        Dim encryptor As ICryptoTransform = myDES.CreateEncryptor() 'Create a DES encryptor from this instance
-        objCryptoStream = New CryptoStream(fsOutput, encryptor, CryptoStreamMode.Write)         ' Create the crypto stream
+        Try
+            myDES.Key = System.Text.Encoding.ASCII.GetBytes(sKey)   ' Set the secret key for the DES algorithm.
+            myDES.IV = System.Text.Encoding.ASCII.GetBytes(sKey)    ' Set the initialization vector for the DES algorithm.
+            Dim encryptor As ICryptoTransform = myDES.CreateEncryptor() 'Create a DES encryptor from this instance
+            objCryptoStream = New CryptoStream(fsOutput, encryptor, CryptoStreamMode.Write)         ' Create the crypto stream
+        Catch
+            fsOutput.Close()
+            Throw
+        End Try
 
         Return objCryptoStream
     End Function
@@ -39,7 +48,7 @@ Module Encryption
             If cryptostream Is Nothing = False Then
 
                 Dim parisedByte() As Char = inputString.ToCharArray() 'Convert string to char array
-                Dim bytes() As Byte = System.Text.Encoding.ASCII.GetBytes(parisedByte) 'Convert parisedByte array to byte array
+                Dim bytes() As Byte = System.Text.Encoding.UTF8.GetBytes(parisedByte) 'Convert parisedByte array to byte array
                 cryptostream.Write(bytes, 0, bytes.Length)  ' Write the contents of the input string
 
                 cryptostream.Close()    ' Sever the file connections
@@ -59,20 +68,25 @@ Module Encryption
         Dim myDES As DESCryptoServiceProvider  'Create an instance of DESCryptoServiceProvider object to encrypt the data.
         myDES = New DESCryptoServiceProvider
 
-        'A 64 bit key and IV is required for this provider.
-        'Set the secret key for the DES algorithm.
-        myDES.Key = System.Text.Encoding.ASCII.GetBytes(sKey)
-        'Set the initialization vector for the DES algorithm.
-        myDES.IV = System.Text.Encoding.ASCII.GetBytes(sKey)
+        Try
+            'A 64 bit key and IV is required for this provider.
+            'Set the secret key for the DES algorithm.
+            myDES.Key = System.Text.Encoding.ASCII.GetBytes(sKey)
+            'Set the initialization vector for the DES algorithm.
+            myDES.IV = System.Text.Encoding.ASCII.GetBytes(sKey)
 
-        Dim encryptor As ICryptoTransform = myDES.CreateEncryptor()
-        objCryptoStream = New CryptoStream(fsOutput, encryptor, CryptoStreamMode.Write)
+            Dim encryptor As ICryptoTransform = myDES.CreateEncryptor()
+            objCryptoStream = New CryptoStream(fsOutput, encryptor, CryptoStreamMode.Write)
 
-        Dim parisedByte() As Char = inputString.ToCharArray() 'Convert string to char array
-        Dim bytes() As Byte = System.Text.Encoding.ASCII.GetBytes(parisedByte) 'Convert parisedByte array to byte array
-        objCryptoStream.Write(bytes, 0, bytes.Length)  ' Write the contents of the input string
+            Dim parisedByte() As Char = inputString.ToCharArray() 'Convert string to char array
+            Dim bytes() As Byte = System.Text.Encoding.UTF8.GetBytes(parisedByte) 'Convert parisedByte array to byte array
+            objCryptoStream.Write(bytes, 0, bytes.Length)  ' Write the contents of the input string
 
-        objCryptoStream.Close()    ' Sever the file connections
+            objCryptoStream.Close()    ' Sever the file connections
+        Catch
+            fsOutput.Close()
+            Throw
+        End Try
 
     End Sub
 
