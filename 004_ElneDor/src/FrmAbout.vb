@@ -41,7 +41,7 @@ Partial Friend Class FrmAbout
         Try
             ' Starting a URL or mailto target opens the registered browser or mail client.
             FileManager.LaunchShell(e.Link.LinkData.ToString)
-        Catch ex As ApplicationException
+        Catch ex As System.ComponentModel.Win32Exception
             ShowNoticeWindow("Default Email Client is not properly set.")
         Catch ex2 As Exception
             ShowNoticeWindow("Unexpected error happened: " & ex2.ToString)
@@ -51,7 +51,7 @@ Partial Friend Class FrmAbout
     Private Sub llb_Web_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llb_Web.LinkClicked
         Try
             FileManager.LaunchShell(e.Link.LinkData.ToString)
-        Catch ex As ApplicationException
+        Catch ex As System.ComponentModel.Win32Exception
             ShowNoticeWindow("Default Web Browser is not properly set.")
         Catch ex2 As Exception
             ShowNoticeWindow("Unexpected error happened: " & ex2.ToString)
@@ -73,6 +73,8 @@ Partial Friend Class FrmAbout
         frmWarning.MinimizeBox = False
         frmWarning.MaximizeBox = False
         frmWarning.ShowDialog(Me)
+        Me.RemoveOwnedForm(frmWarning)
+        frmWarning.Dispose()
     End Sub
 
 End Class
