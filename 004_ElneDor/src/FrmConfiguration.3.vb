@@ -279,7 +279,9 @@ Partial Friend Class FrmConfiguration
             ' The selector is closed only when the confirmation was answered Yes, because only
             ' then is it created.
             frmTurboFolderLocationSelector.Close()
+            frmTurboFolderLocationSelector.Dispose()
         End If
+        frmTurboFolderRecreationConfirmer.Dispose()
 
         ' The advanced panel is refreshed whatever the dialogs returned.
         UpdateAdvancedPanel()
@@ -618,6 +620,7 @@ Partial Friend Class FrmConfiguration
             frmFrmTurboFolderViewer.TopMost = DirectCast(Owner, FrmSLBase).GetGeminiConfig.GetAlwaysTopMost
             frmFrmTurboFolderViewer.ShowInTaskbar = False
             frmFrmTurboFolderViewer.ShowDialog(Me)
+            frmFrmTurboFolderViewer.Dispose()
         End If
     End Sub
 
