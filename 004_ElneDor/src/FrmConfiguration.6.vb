@@ -296,6 +296,8 @@ Partial Friend Class FrmConfiguration
                 Return False
             End If
 
+            Return True
+
         Catch ex As Exception
             ' Any exception from either save, the path check, collection or initialization ends
             ' here. It shows its message and returns False.
