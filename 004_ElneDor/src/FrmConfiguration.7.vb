@@ -517,6 +517,7 @@ Partial Friend Class FrmConfiguration
         objNotice.MaximizeBox = False
 
         objNotice.ShowDialog(Me)
+        objNotice.Dispose()
         Return
     End Sub
     ''' <summary>
