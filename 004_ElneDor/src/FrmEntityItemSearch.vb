@@ -119,7 +119,12 @@ Friend Class FrmEntityItemSearch
             Try
                 mySessionManager = New QBSessionManager
                 mySessionManager.OpenConnection("", "SourceLink")
-                mySessionManager.BeginSession("", ENOpenMode.omDontCare)
+                Try
+                    mySessionManager.BeginSession("", ENOpenMode.omDontCare)
+                Catch
+                    mySessionManager.CloseConnection()
+                    Throw
+                End Try
                 ' Set after both open calls succeed. Each branch resets it once the session is
                 ' closed, so an exception while filling the list does not end the session twice.
                 cbolConnectionOpen = True
@@ -336,11 +341,11 @@ Friend Class FrmEntityItemSearch
                         btn_Select.Enabled = True
                     ElseIf response.StatusCode = 1 Or response.StatusCode = 500 Then
                         ShowSmallNoticeWindow("No record found in QuickBooks.")
-                        btn_Select.Enabled = False
+                        ClearTheTable()
                         Exit Sub
                     Else
                         ShowSmallNoticeWindow("Unexpected return from QuickBooks.")
-                        btn_Select.Enabled = False
+                        ClearTheTable()
                         Exit Sub
                     End If
                     Dim ORItemRetList As IORItemRetList
@@ -469,6 +474,7 @@ Friend Class FrmEntityItemSearch
                 ' Only end the session if it was opened and not yet closed by the branch that
                 ' failed.
                 If cbolConnectionOpen = True Then
+                    cbolConnectionOpen = False
                     'Problem has perhaps occurred and the connection is closed before end of session
                     mySessionManager.EndSession()
                     mySessionManager.CloseConnection()
