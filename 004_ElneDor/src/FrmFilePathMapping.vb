@@ -353,6 +353,7 @@ Partial Friend Class FrmFilePathMapping
 		objForm.MinimizeBox = False
 		objForm.MaximizeBox = False
 		objForm.ShowDialog(Me)
+		objForm.Dispose()
 	End Sub
 	''' <summary>
 	''' Same as above, but callers pass a caption so each handler's warning can be told apart.
@@ -370,6 +371,7 @@ Partial Friend Class FrmFilePathMapping
 		objForm.MinimizeBox = False
 		objForm.MaximizeBox = False
 		objForm.ShowDialog(Me)
+		objForm.Dispose()
 	End Sub
 
 End Class
