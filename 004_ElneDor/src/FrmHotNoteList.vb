@@ -253,6 +253,7 @@ Friend Class FrmHotNoteList
                 Me.UpdateTheViewList()
             End If
         End If
+        MyQuestionPanel.Dispose()
     End Sub
 
     Private Sub DisplayThisNote()
@@ -299,6 +300,7 @@ Friend Class FrmHotNoteList
         MyNoticePanel.MaximizeBox = False
 
         MyNoticePanel.ShowDialog()
+        MyNoticePanel.Dispose()
 
     End Sub
 
