@@ -8,6 +8,10 @@ Imports System.Windows.Forms
 Partial Friend Class FrmMainWindow
 	Inherits System.Windows.Forms.Form
 
+    <DllImport("user32.dll", EntryPoint:="DestroyIcon")> _
+    Private Shared Function DestroyShellIcon(ByVal hIcon As IntPtr) As Boolean
+    End Function
+
     'This method create a new outlook email with all selected files.
     'If attachRecord is true then the exported file of the transaction will be attached as well.
     Private Sub DoCreateEmailWithSelectedLinks(ByVal attachRecord As Boolean)
@@ -155,7 +159,7 @@ Partial Friend Class FrmMainWindow
                             Else
                                 SaveFileDialog_SL.InitialDirectory = Callback.strCompanyFilePath
                             End If
-                            SaveFileDialog_SL.FileName = fileName + "." + origExtension
+                            SaveFileDialog_SL.FileName = fileName
                         End If
 
                         ' Nothing is copied here. Only the target path is stored, and
@@ -231,7 +235,7 @@ Partial Friend Class FrmMainWindow
                             Else
                                 SaveFileDialog_SL.InitialDirectory = Callback.strCompanyFilePath
                             End If
-                            SaveFileDialog_SL.FileName = fileName + "." + origExtension
+                            SaveFileDialog_SL.FileName = fileName
                         End If
 
                         If SaveFileDialog_SL.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
@@ -297,10 +301,12 @@ Partial Friend Class FrmMainWindow
                             ' The icon is turned into a bitmap so the picture box holds an image
                             ' of its own.
                             frmProperties.pbx_Icon.Image = imgIcon.ToBitmap()
+                            imgIcon.Dispose()
+                            DestroyShellIcon(shFile.hIcon)
                             Dim infoFile As New System.IO.FileInfo(replacedPath)
                             frmProperties.lbl_Created.Text = GetAdjustedShortString(infoFile.CreationTime.ToString, frmProperties.lbl_Created)
                             frmProperties.ToolTip_Info.SetToolTip(frmProperties.lbl_Created, infoFile.CreationTime.ToString)
-                            frmProperties.lbl_Modified.Text = GetAdjustedShortString(infoFile.LastWriteTime.ToString, frmProperties.lbl_Created)
+                            frmProperties.lbl_Modified.Text = GetAdjustedShortString(infoFile.LastWriteTime.ToString, frmProperties.lbl_Modified)
                             frmProperties.ToolTip_Info.SetToolTip(frmProperties.lbl_Modified, infoFile.LastWriteTime.ToString)
                         Else
                             frmProperties.pbx_Icon.Enabled = False
@@ -354,6 +360,7 @@ Partial Friend Class FrmMainWindow
                         ' The dialog is modal and owned by this window. TopMost keeps it above
                         ' other windows.
                         frmProperties.ShowDialog(Me)
+                        frmProperties.Dispose()
                     ElseIf lstLinkedFile.GetItemType(index) = ListOfLinkedItems.LinkType.Folder Then
                         Dim fullPath As String = lstLinkedFile.GetFullPath(index)
                         Dim replacedPath As String = DirectCast(Owner, FrmSLBase).GetFilePathMappingCondition.GetReplacedPath(fullPath)
@@ -372,7 +379,7 @@ Partial Friend Class FrmMainWindow
                             Dim infoFile As New System.IO.FileInfo(replacedPath)
                             frmProperties.lbl_Created.Text = GetAdjustedShortString(infoFile.CreationTime.ToString, frmProperties.lbl_Created)
                             frmProperties.ToolTip_Info.SetToolTip(frmProperties.lbl_Created, infoFile.CreationTime.ToString)
-                            frmProperties.lbl_Modified.Text = GetAdjustedShortString(infoFile.LastWriteTime.ToString, frmProperties.lbl_Created)
+                            frmProperties.lbl_Modified.Text = GetAdjustedShortString(infoFile.LastWriteTime.ToString, frmProperties.lbl_Modified)
                             frmProperties.ToolTip_Info.SetToolTip(frmProperties.lbl_Modified, infoFile.LastWriteTime.ToString)
                         Else
                             frmProperties.pbx_Icon.Enabled = False
@@ -420,6 +427,7 @@ Partial Friend Class FrmMainWindow
                             End If
                         End If
                         frmProperties.ShowDialog(Me)
+                        frmProperties.Dispose()
                     End If
                 Catch exp As System.Exception
                     ShowNoticeWindow("An error occurred. [FMW-251]" + ControlChars.CrLf + exp.Message)
@@ -458,10 +466,10 @@ Partial Friend Class FrmMainWindow
             For index = 0 To lstLinkedFile.GetNumberofFiles - 1
                 Dim tempItemType As ListOfLinkedItems.LinkType = lstLinkedFile.GetItemType(index)
                 If tempItemType = ListOfLinkedItems.LinkType.File Then
-                    Dim curLink As String = lstLinkedFile.GetFullPath(index)
+                    Dim curLink As String = DirectCast(Owner, FrmSLBase).GetFilePathMappingCondition.GetReplacedPath(lstLinkedFile.GetFullPath(index))
                     Dim targetPath As String = lstLinkedFile.GetAfterSavePathByIndex(index)
 
-                    ' The stored path is used as is, without path mapping. Missing sources are
+                    ' The stored path is used after path mapping is applied. Missing sources are
                     ' skipped silently. The comparison ignores case, so "C:\A.pdf" and "c:\a.pdf"
                     ' count as the same file and nothing is transferred.
                     If System.IO.File.Exists(curLink) AndAlso curLink.ToLower.Equals(targetPath.ToLower) = False Then
