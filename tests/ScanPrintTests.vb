@@ -211,7 +211,7 @@ Public Class ScanPrintTests
         Assert.StartsWith("Temp-Print.txt", strPrinted(0))
         Assert.StartsWith("Untitled", strPrinted(1))
         Assert.StartsWith("letter.doc", strPrinted(2))
-        Assert.False(File.Exists("\Temp-Print.txt"))
+        Assert.False(File.Exists(Path.Combine(Path.GetTempPath(), "Temp-Print.txt")))
     End Sub
 
     ' Print Summary: OK in the print dialog prints the record and its links (TextFilePrintDocument); Cancel

@@ -221,7 +221,11 @@ Partial Friend Class FrmMainWindow
                         ' Removed files under the record's folder are moved into the recycle-bin
                         ' folder, not deleted. A failure here is only shown to the user and does
                         ' not stop the transfer below.
-                        File.Move(objLFiles.GetRemovedFileFullPath(i), CType(objTurboFolder.GetRecycleBinPath() + strActualNewFileName, String))
+                        Try
+                            File.Move(objLFiles.GetRemovedFileFullPath(i), CType(objTurboFolder.GetRecycleBinPath() + strActualNewFileName, String))
+                        Catch ex As Exception
+                            MsgBox(ex.Message, MsgBoxStyle.OkOnly, "SourceLink")
+                        End Try
                     End If
                 End If
             Next
@@ -250,10 +254,16 @@ Partial Friend Class FrmMainWindow
                     strExtension = strFileName.Split("."c)
                     strExtensionName = strExtension(strExtension.Length - 1)
                     strNewFileName = ""
-                    ' Only AutoName and KeepTheSame set a name here. Any other rename mode leaves
-                    ' the new name empty.
+                    ' AutoName, CustomizedName and KeepTheSame set a name here. Any other rename
+                    ' mode leaves the new name empty.
                     If objConfig.AfterLinkAutoChange = GeminiConfig.AutoNameChangeType.AutoName Then
                         strNewFileName = AutoFileNameHelper.GetTFAutoFileName(objQBRecordItem, i) + "." + strExtensionName
+                    ElseIf objConfig.AfterLinkAutoChange = GeminiConfig.AutoNameChangeType.CustomizedName Then
+                        strNewFileName = AfterLinkActionHelper.GetMyOwnFileName(objQBRecordItem, _
+                                                                                i, _
+                                                                                objConfig.AfterLinkMyOwnName1, _
+                                                                                objConfig.AfterLinkMyOwnName2, _
+                                                                                objConfig.AfterLinkMyOwnName3) + "." + strExtensionName
                     ElseIf objConfig.AfterLinkAutoChange = GeminiConfig.AutoNameChangeType.KeepTheSame Then
                         strNewFileName = strFileName
                     End If
@@ -530,7 +540,7 @@ Partial Friend Class FrmMainWindow
             End If
 
             ' The file name is fixed, so each call overwrites the previous summary.
-            Dim strFilePath As String = Environment.SystemDirectory + "\Temp-Print.txt"
+            Dim strFilePath As String = Path.Combine(Path.GetTempPath(), "Temp-Print.txt")
 
             swPrint = New StreamWriter(strFilePath)
             swPrint.Write(strPath)
