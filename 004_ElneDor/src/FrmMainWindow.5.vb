@@ -94,10 +94,12 @@ Partial Friend Class FrmMainWindow
     Else
       oneList = CType(Owner, FrmSLBase).GetListofLinkedFile
 
-      ' The loop bound is the selected count read when each pass starts, and every pass maps
-      ' back to a row through SelectedIndices.
-      For intscan As Integer = 0 To Me.lvw_List.SelectedItems.Count - 1
-        intItemIndex = CInt(Me.lvw_List.SelectedIndices.Item(intscan))
+      ' The selected indices are copied before the loop, so each pass maps back to a row
+      ' through that copy even as rows are deselected.
+      Dim arrSelected(Me.lvw_List.SelectedIndices.Count - 1) As Integer
+      Me.lvw_List.SelectedIndices.CopyTo(arrSelected, 0)
+      For intscan As Integer = 0 To arrSelected.Length - 1
+        intItemIndex = arrSelected(intscan)
         ' A row stays selected only while the linked list reports data at the same index. This
         ' relies on row order in lvw_List matching index order in the owner's list.
         Me.lvw_List.Items(intItemIndex).Selected = oneList.IsThereData(intItemIndex)
