@@ -69,8 +69,12 @@ Partial Friend Class FrmMainWindow
                 ' A fresh image list per refresh keeps icon indices starting at zero and matching
                 ' the rows.
                 Dim smallImgList As New System.Windows.Forms.ImageList
+                Dim oldImgList As System.Windows.Forms.ImageList = lvw_List.SmallImageList
                 lvw_List.SmallImageList = smallImgList
                 lvw_List.LargeImageList = smallImgList
+                If oldImgList IsNot Nothing Then
+                    oldImgList.Dispose()
+                End If
                 For intCounter As Integer = 0 To objList.GetNumberofFiles - 1
                     Dim lstTemp As New System.Windows.Forms.ListViewItem
                     Dim strPath As String
@@ -98,6 +102,8 @@ Partial Friend Class FrmMainWindow
                             ' items shown greyed get no image.
                             intIconIndex = smallImgList.Images.Count
                             smallImgList.Images.Add(objIcon)
+                            objIcon.Dispose()
+                            DestroyIcon(fi.hIcon)
                             lstTemp.ImageIndex = intIconIndex
                             Dim strItem As String = strShortPath
                             Dim strItemList As String()
@@ -122,6 +128,8 @@ Partial Friend Class FrmMainWindow
                             objIcon = System.Drawing.Icon.FromHandle(fi.hIcon)
                             intIconIndex = smallImgList.Images.Count
                             smallImgList.Images.Add(objIcon)
+                            objIcon.Dispose()
+                            DestroyIcon(fi.hIcon)
                             lstTemp.ImageIndex = intIconIndex
                             Dim strItem As String = strPath
                             Dim strItemList As String()
@@ -162,40 +170,46 @@ Partial Friend Class FrmMainWindow
         End Try
     End Sub
 
+    <DllImport("user32.dll")>
+    Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+    End Function
+
     Private Function GetAdjustedShortString(ByVal strTemp As String, ByVal objListView As System.Windows.Forms.ListView, ByVal intMaxLength As Integer) As String
         '   Returns a string with limited width which is fitted in the listview
-        Dim intLengthOfString As Integer = CInt(CreateGraphics().MeasureString(strTemp, objListView.Font).Width)
-        Dim intCurrentLength As Integer
+        Using g As System.Drawing.Graphics = CreateGraphics()
+            Dim intLengthOfString As Integer = CInt(g.MeasureString(strTemp, objListView.Font).Width)
+            Dim intCurrentLength As Integer
 
-        ' A negative width means the column has no room, so nothing is shown.
-        If intMaxLength < 0 Then
-            Return ""
-        End If
+            ' A negative width means the column has no room, so nothing is shown.
+            If intMaxLength < 0 Then
+                Return ""
+            End If
 
-        If intLengthOfString > intMaxLength Then
-            '   Adjust the string with only maximum accepted size
-            Dim intAcceptedMaxLength As Integer = intMaxLength - CInt(CreateGraphics().MeasureString("..", objListView.Font).Width)
-            Dim index As Integer = 0
+            If intLengthOfString > intMaxLength Then
+                '   Adjust the string with only maximum accepted size
+                Dim intAcceptedMaxLength As Integer = intMaxLength - CInt(g.MeasureString("..", objListView.Font).Width)
+                Dim index As Integer = 0
 
-            ' Worked case: with a 100 px limit and ".." measuring 8 px, characters are added until
-            ' the prefix reaches 92 px.
-            While intCurrentLength < intAcceptedMaxLength
-                index += 1
-                intCurrentLength = CInt(CreateGraphics().MeasureString(strTemp.Substring(0, index), objListView.Font).Width)
-            End While
+                ' Worked case: with a 100 px limit and ".." measuring 8 px, characters are added until
+                ' the prefix reaches 92 px.
+                While intCurrentLength < intAcceptedMaxLength
+                    index += 1
+                    intCurrentLength = CInt(g.MeasureString(strTemp.Substring(0, index), objListView.Font).Width)
+                End While
 
-            ' The loop stops at the first prefix at or past the allowed width, so one character is
-            ' dropped before adding "..".
-            strTemp = strTemp.Substring(0, index - 1) + ".."
+                ' The loop stops at the first prefix at or past the allowed width, so one character is
+                ' dropped before adding "..".
+                strTemp = strTemp.Substring(0, index - 1) + ".."
 
-            ' Pads with extra dots while one more still fits under the limit, so shortened names
-            ' end close to the column edge.
-            While CInt(CreateGraphics().MeasureString((strTemp + "."), objListView.Font).Width) < intMaxLength
-                strTemp = strTemp + "."
-            End While
-        End If
+                ' Pads with extra dots while one more still fits under the limit, so shortened names
+                ' end close to the column edge.
+                While CInt(g.MeasureString((strTemp + "."), objListView.Font).Width) < intMaxLength
+                    strTemp = strTemp + "."
+                End While
+            End If
 
-        Return strTemp
+            Return strTemp
+        End Using
     End Function
 
 End Class

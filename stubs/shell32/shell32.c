@@ -2,7 +2,8 @@
  * icon of each linked file and folder. Windows DLLs can't be had here: this answers the display
  * name and type name of the path, and for SHGFI_ICON a 16x16 icon drawn here (a folder or a page),
  * made through libgdiplus, whose HICON is what System.Drawing.Icon.FromHandle reads under Mono.
- * Returns 0 when the path does not exist, 1 otherwise. */
+ * Returns 0 when the path does not exist, 1 otherwise. user32.dll's DestroyIcon, which frees that
+ * icon once the caller holds its own copy, is mapped here as well. */
 #include <string.h>
 #include <sys/stat.h>
 
@@ -64,4 +65,9 @@ void *SHGetFileInfo(const char *pszPath, int dwFileAttributes, SHFILEINFOA *psfi
     if (uFlags & SHGFI_ICON)
         psfi->hIcon = make_icon(folder);
     return (void *)1;
+}
+
+int DestroyIcon(void *hIcon)
+{
+    return hIcon && GdipDisposeImage(hIcon) == 0;
 }
