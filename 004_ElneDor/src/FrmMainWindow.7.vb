@@ -286,36 +286,38 @@ Partial Friend Class FrmMainWindow
         Dim iStartWidth As Integer
 
 
-        'find the string width in pixel of the current full string
-        iTempWidth = CInt(objLinkLabel.CreateGraphics.MeasureString(strTemp, objLinkLabel.Font).Width)
-        'the final string length when displayed will be
-        If (strTemp = "" Or objLinkLabel.Width = 0) Then
-            Return ""
-        End If
-        'if the temp length is more than the lbl's width, then only substring is performed
-        If (iTempWidth > objLinkLabel.Width) Then
-            ' The target width keeps room for the two trailing dots. For example, with a 100 px
-            ' label and ".." measuring 8 px, the text itself may use up to 92 px.
-            iFinalWidth = objLinkLabel.Width - CInt(objLinkLabel.CreateGraphics.MeasureString("..", objLinkLabel.Font).Width)
-            'find the first string's width
-            iStartWidth = 0
-            i = 0
-            ' This stops at the first prefix whose width reaches the target. That prefix is one
-            ' character too wide, so only i - 1 characters are kept below. For example, if 15
-            ' characters measure 93 px against a 92 px target, 14 characters are kept.
-            Do Until (iStartWidth >= iFinalWidth)
-                'increase the sub string's length one char by one char
-                i += 1
-                'calculate its new width
-                iStartWidth = CInt(objLinkLabel.CreateGraphics.MeasureString(strTemp.Substring(0, i), objLinkLabel.Font).Width)
-            Loop
-            'put the two dot at the end
-            strTemp = strTemp.Substring(0, i - 1) & ".."
-            'add more and more dot until the width in pixel has reached the lbl width
-            Do Until (CInt(objLinkLabel.CreateGraphics.MeasureString(strTemp & ".", objLinkLabel.Font).Width) >= objLinkLabel.Width)
-                strTemp += "."
-            Loop
-        End If
+        Using g As Graphics = objLinkLabel.CreateGraphics()
+            'find the string width in pixel of the current full string
+            iTempWidth = CInt(g.MeasureString(strTemp, objLinkLabel.Font).Width)
+            'the final string length when displayed will be
+            If (strTemp = "" Or objLinkLabel.Width = 0) Then
+                Return ""
+            End If
+            'if the temp length is more than the lbl's width, then only substring is performed
+            If (iTempWidth > objLinkLabel.Width) Then
+                ' The target width keeps room for the two trailing dots. For example, with a 100 px
+                ' label and ".." measuring 8 px, the text itself may use up to 92 px.
+                iFinalWidth = objLinkLabel.Width - CInt(g.MeasureString("..", objLinkLabel.Font).Width)
+                'find the first string's width
+                iStartWidth = 0
+                i = 0
+                ' This stops at the first prefix whose width reaches the target. That prefix is one
+                ' character too wide, so only i - 1 characters are kept below. For example, if 15
+                ' characters measure 93 px against a 92 px target, 14 characters are kept.
+                Do Until (iStartWidth >= iFinalWidth)
+                    'increase the sub string's length one char by one char
+                    i += 1
+                    'calculate its new width
+                    iStartWidth = CInt(g.MeasureString(strTemp.Substring(0, i), objLinkLabel.Font).Width)
+                Loop
+                'put the two dot at the end
+                strTemp = strTemp.Substring(0, Math.Max(i - 1, 0)) & ".."
+                'add more and more dot until the width in pixel has reached the lbl width
+                Do Until (CInt(g.MeasureString(strTemp & ".", objLinkLabel.Font).Width) >= objLinkLabel.Width)
+                    strTemp += "."
+                Loop
+            End If
+        End Using
         Return strTemp
     End Function
 
