@@ -215,6 +215,10 @@ Partial Friend Class FrmMainWindow
                                 OpenFileDialog.FilterIndex = 1
                             ElseIf strTmpFileName.ToUpper.EndsWith(".PDF") Then
                                 OpenFileDialog.FilterIndex = 4
+                            ElseIf strTmpFileName.ToUpper.EndsWith(".BMP") Then
+                                OpenFileDialog.FilterIndex = 2
+                            ElseIf strTmpFileName.ToUpper.EndsWith(".TIF") Then
+                                OpenFileDialog.FilterIndex = 3
                             Else
                                 OpenFileDialog.FilterIndex = 0
                             End If
@@ -345,7 +349,7 @@ Partial Friend Class FrmMainWindow
                                 MsgBox("To Be Processed Location is not a valid. Please check the location at the configuration.", , "SourceLink")
                                 DebugMessage = DebugMessage & Now.ToShortTimeString & ": Msg displayed 'To Be Processed Location is not a valid. Please check the location at the Configuration.'" & vbCrLf
                             End If
-                        ElseIf GeminiConfig.EnableAutoDrop Then
+                        ElseIf GeminiConfig.EnableTurboName And GeminiConfig.EnableAutoDrop Then
 
                             If IO.Directory.Exists(GeminiConfig.AutoDropLocation) Then
                                 strTmpFileName = FileManager.ReceiveTheAlternateFileName(GeminiConfig.AutoDropLocation, strTmpFileName)
@@ -492,6 +496,8 @@ Partial Friend Class FrmMainWindow
             frmAbt = New FrmAbout
             Me.AddOwnedForm(frmAbt)
         ElseIf Not frmAbt.Visible Then
+            Me.RemoveOwnedForm(frmAbt)
+            frmAbt.Dispose()
             frmAbt = New FrmAbout
             Me.AddOwnedForm(frmAbt)
         End If
