@@ -350,9 +350,15 @@ Public Class FrmQuickSearch
                 ' Creating the message set request for each QB txn type
                 objQBSessionManagerBackup = New QBSessionManagerClass()
                 ' OpenConnection and BeginSession must both succeed before the flag below goes
-                ' True. If either one throws, the Catch skips EndSession and CloseConnection.
+                ' True. If either one throws, the Catch skips EndSession, and a connection left
+                ' open by a failed BeginSession is closed before the error is passed on.
                 objQBSessionManagerBackup.OpenConnection("", "SourceLink")
-                objQBSessionManagerBackup.BeginSession("", ENOpenMode.omDontCare)
+                Try
+                    objQBSessionManagerBackup.BeginSession("", ENOpenMode.omDontCare)
+                Catch
+                    objQBSessionManagerBackup.CloseConnection()
+                    Throw
+                End Try
                 ' Set only after BeginSession returns. The Catch relies on it to know that a
                 ' session is still open and must be ended.
                 Me.bolConnectionOpen = True
@@ -1969,6 +1975,8 @@ Public Class FrmQuickSearch
         frmNoticeWindow.ShowInTaskbar = False
         frmNoticeWindow.Label.Text = strMessage
         frmNoticeWindow.ShowDialog(Me)
+        Me.RemoveOwnedForm(frmNoticeWindow)
+        frmNoticeWindow.Dispose()
     End Sub
 #End Region
 End Class
