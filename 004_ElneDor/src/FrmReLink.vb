@@ -346,13 +346,14 @@ Friend Class FrmReLink
     ''' </summary>
     Private Function GetAdjustedShortString(ByVal strTemp As String, ByVal objLinkLabel As System.Windows.Forms.Label) As String
 
-        Dim intLbl_Width As Integer = objLinkLabel.CreateGraphics.MeasureString(strTemp, objLinkLabel.Font).Width
+        Dim objGraphics As System.Drawing.Graphics = objLinkLabel.CreateGraphics
+        Dim intLbl_Width As Integer = objGraphics.MeasureString(strTemp, objLinkLabel.Font).Width
         Dim intAllowed_Width As Integer
         Dim i, intTemp As Integer
 
         If intLbl_Width > objLinkLabel.Width Then
             'If the Width of the label exceeds the given max width, abbreviate the string
-            intAllowed_Width = objLinkLabel.Width - CInt(objLinkLabel.CreateGraphics.MeasureString("..", objLinkLabel.Font).Width)
+            intAllowed_Width = objLinkLabel.Width - CInt(objGraphics.MeasureString("..", objLinkLabel.Font).Width)
 
             i = 0
             ' intTemp starts at 0, so at least one character is measured. The loop stops at the
@@ -360,7 +361,7 @@ Friend Class FrmReLink
             While intTemp < intAllowed_Width
 
                 i = i + 1
-                intTemp = objLinkLabel.CreateGraphics.MeasureString(strTemp.Substring(0, i), objLinkLabel.Font).Width
+                intTemp = objGraphics.MeasureString(strTemp.Substring(0, i), objLinkLabel.Font).Width
 
             End While
 
@@ -368,12 +369,13 @@ Friend Class FrmReLink
             ' is 1.
             strTemp = strTemp.Substring(0, i - 1) & ".."
 
-            While CInt(objLinkLabel.CreateGraphics.MeasureString(strTemp & ".", objLinkLabel.Font).Width) < objLinkLabel.Width
+            While CInt(objGraphics.MeasureString(strTemp & ".", objLinkLabel.Font).Width) < objLinkLabel.Width
                 strTemp = strTemp & "."
             End While
 
         End If
 
+        objGraphics.Dispose()
         GetAdjustedShortString = strTemp
 
     End Function
@@ -413,6 +415,7 @@ Friend Class FrmReLink
         noticeForm.MaximizeBox = False
 
         noticeForm.ShowDialog(Me)
+        noticeForm.Dispose()
 
     End Sub
 
