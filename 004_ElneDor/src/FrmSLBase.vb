@@ -2163,9 +2163,6 @@ Friend Class FrmSLBase
                 '---[Popup the dlg window]---'
                 DoSaveLinkedFiles()
             Else
-                UpdateBaseQBRecordAndPushTheCurrent(New QBRecordItem())
-                UpdateBaseLinkedFilesList(New ListOfLinkedItems())
-
                 UpdateGeminiWindow()
             End If
         Else
@@ -2714,6 +2711,7 @@ Friend Class FrmSLBase
                 Next i
             End If
             ShowSmallNoticeWindow("Done.", "SourceLink")
+            Return True
         Catch ex As Exception
             '---[Something's wrong]---'
             '---[Popup the dlg window]---'
@@ -2778,7 +2776,13 @@ Friend Class FrmSLBase
     ''' </summary>
     Friend Function PerformPermanentFixForCurrRecord() As Boolean
         Dim objQBSessionManager As QBFC5Lib.QBSessionManager
+        Dim frmSaving As FrmPleaseWait
         Try
+            Dim objListItem As ListOfLinkedItems
+            Dim objQBRecord As QBRecordItem
+            objListItem = lstLinkedFiles
+            objQBRecord = objQBRecordItem
+
             If lstLinkedFiles.GetEverChanged() Then
                 Dim strTempMessage As String
                 Dim frmCallee As FrmCallee
@@ -2808,6 +2812,7 @@ Friend Class FrmSLBase
                 End If
                 '---[Popup the dlg window]---'
                 DoSaveLinkedFiles()
+                UpdateBaseQBRecord(objQBRecord)
             End If
 
             If Not frmVerifyLinkWindow Is Nothing Then
@@ -2815,7 +2820,7 @@ Friend Class FrmSLBase
                 frmVerifyLinkWindow.Update()
             End If
 
-            Dim frmSaving As New FrmPleaseWait()
+            frmSaving = New FrmPleaseWait()
             AddOwnedForm(frmSaving)
             frmSaving.ShowInTaskbar = False
             frmSaving.Begin("Please wait: Saving the list.")
@@ -2836,10 +2841,6 @@ Friend Class FrmSLBase
             objMsgSetRequest1.Attributes.OnError = QBFC5Lib.ENRqOnError.roeStop
 
             Dim i As Integer
-            Dim objListItem As ListOfLinkedItems
-            Dim objQBRecord As QBRecordItem
-            objListItem = lstLinkedFiles
-            objQBRecord = objQBRecordItem
 
             Dim strFromFile, strToSaveFile As String
             Dim qbDataExtMod As QBFC5Lib.IDataExtMod
@@ -2901,8 +2902,12 @@ Friend Class FrmSLBase
             End If
 
             ShowSmallNoticeWindow("Done.", "SourceLink")
+            Return True
 
         Catch ex As Exception
+            If Not frmSaving Is Nothing Then
+                frmSaving.Close()
+            End If
             ShowNoticeWindow("Unexpected error has occurred:" & vbCrLf & ex.Message, "[FSLB-231]")
             If Not objQBSessionManager Is Nothing Then
                 objQBSessionManager.EndSession()
