@@ -341,8 +341,8 @@ Partial Public Class FrmTurboFolderViewer
         Dim blnQBFCOpen As Boolean = False
         Try
             OpenQBFCConnection()
-            blnQBFCOpen = True
             qbSessionManager.BeginSession("", ENOpenMode.omDontCare)
+            blnQBFCOpen = True
 
             ' Asks for a US-edition request set at qbXML spec version 3.0, so only requests from
             ' that version can be appended.
