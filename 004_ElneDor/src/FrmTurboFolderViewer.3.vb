@@ -48,6 +48,7 @@ Partial Public Class FrmTurboFolderViewer
                 Cursor = Cursors.Default
             End If
         Catch ex As Exception
+            Cursor = Cursors.Default
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error in reading the folder structure.")
         End Try
 
@@ -216,7 +217,11 @@ Partial Public Class FrmTurboFolderViewer
 
     Private Sub MenuItem_LinkedFiles_Delete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem_LinkedFiles_Delete.Click
         If lvw_LinkedFile.SelectedItems.Count > 0 Then
-            Me.DeleteSelectedFile(lvw_LinkedFile.SelectedItems(0))
+            Dim lvItems(lvw_LinkedFile.SelectedItems.Count - 1) As ListViewItem
+            lvw_LinkedFile.SelectedItems.CopyTo(lvItems, 0)
+            For Each lvItem As ListViewItem In lvItems
+                Me.DeleteSelectedFile(lvItem)
+            Next
         End If
     End Sub
 
