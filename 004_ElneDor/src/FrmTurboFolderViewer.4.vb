@@ -2217,7 +2217,7 @@ Partial Public Class FrmTurboFolderViewer
                                             objCurLItem.SubItems.Add("$" & objresult.TotalAmount.GetAsString)
                                         End If
 
-                                        objCurLItem.Tag = New LViewerNodeTag(strCurrentActFolderPath, objresult.TxnID.GetValue, RecordNodeType.CustomerJob_SalesReceipt, Nothing)
+                                        objCurLItem.Tag = New LViewerNodeTag(strCurrentActFolderPath, objresult.TxnID.GetValue, RecordNodeType.CustomerJob_CreditMemo, Nothing)
                                         Me.lvw_QBRecord.Items.Add(objCurLItem)
                                     End If
                                 End If
