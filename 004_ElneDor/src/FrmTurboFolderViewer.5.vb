@@ -40,10 +40,6 @@ Partial Public Class FrmTurboFolderViewer
   Private Sub InitializeLVWQBRecord(ByVal NodeType As NodeTag.RecordNodeType)
     If NodeType = NodeTag.RecordNodeType._None_ _
     Or NodeType = NodeTag.RecordNodeType.CompanyRootFolder _
-    Or NodeType = NodeTag.RecordNodeType.VendorsFolder _
-    Or NodeType = NodeTag.RecordNodeType.Vendor _
-    Or NodeType = NodeTag.RecordNodeType.CustomersFolder _
-    Or NodeType = NodeTag.RecordNodeType.Customer _
     Or NodeType = NodeTag.RecordNodeType.Customer_Job _
     Or NodeType = NodeTag.RecordNodeType.Employee _
     Or NodeType = NodeTag.RecordNodeType.CompanyFolder _
@@ -173,7 +169,11 @@ Partial Public Class FrmTurboFolderViewer
       Me.lvw_QBRecord.Columns.Add("Item Type", 100, HorizontalAlignment.Right)
       objLVTagDefine.AddColumn(ListViewTagForColumn.enmColumnDataType.StringValue)
 
-    ElseIf NodeType = NodeTag.RecordNodeType.Company_OtherNamesFolder Then
+    ElseIf NodeType = NodeTag.RecordNodeType.Company_OtherNamesFolder _
+    Or NodeType = NodeTag.RecordNodeType.VendorsFolder _
+    Or NodeType = NodeTag.RecordNodeType.Vendor _
+    Or NodeType = NodeTag.RecordNodeType.CustomersFolder _
+    Or NodeType = NodeTag.RecordNodeType.Customer Then
       ResetLVWQBRecord()
 
       Dim objLVTagDefine As New ListViewTagForColumn
@@ -411,6 +411,8 @@ Partial Public Class FrmTurboFolderViewer
           ' 3.
           Dim intTFVImageIndex As Integer = objImageList.Images.Count
           objImageList.Images.Add(objObjIcon)
+          ' The image list keeps its own copy, so the shell's icon handle is released here.
+          DestroyIcon(objShTFVFileInfo.hIcon)
 
           ' Set up ItemImageInfo
           objLVItem.ImageIndex = intTFVImageIndex
@@ -423,6 +425,10 @@ Partial Public Class FrmTurboFolderViewer
     End If
     '****************************************************************************************
   End Sub
+
+  <DllImport("user32.dll")> _
+  Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+  End Function
 
   Private Function GetFileName(ByVal strFullPath As String) As String
     Dim arrFileName() As String = strFullPath.Split(New Char() {"\"c, "/"c})
