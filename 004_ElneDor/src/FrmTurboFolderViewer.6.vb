@@ -38,9 +38,10 @@ Partial Public Class FrmTurboFolderViewer
                     Dim strSplitFileName() As String = strFiles(intCounter).Split("\"c, "/"c)
                     Dim strFileName As String = strSplitFileName(strSplitFileName.Length - 1)
                     ' strPrevLocation is joined directly with the name, so it must end with a
-                    ' backslash. No alternate name is taken here, so a name already present in the
-                    ' recycle bin makes the move throw and ends the whole Sub.
-                    File.Move(strPrevLocation & strFileName, objTFHelper.GetRecycleBinPath + strFileName)
+                    ' backslash. The target name is chosen against the recycle bin path so that an
+                    ' existing file there is not hit.
+                    File.Move(strPrevLocation & strFileName, objTFHelper.GetRecycleBinPath + _
+                            FileManager.ReceiveTheAlternateFileName(objTFHelper.GetRecycleBinPath, strFileName))
                 Next
 
                 For intCounter = 0 To strDirectories.Length - 1
@@ -82,9 +83,8 @@ Partial Public Class FrmTurboFolderViewer
                 For intCounter = 0 To objQBRecordAndItsList.GetListOfLinkedFiles.GetNumberofFiles - 1
 
                     strLinkedFileFullPath = objQBRecordAndItsList.GetListOfLinkedFiles().GetFullPath(intCounter)
-                    ' StartsWith is case-sensitive, so a link that differs from strPrevLocation
-                    ' only in letter case is left unchanged.
-                    If strLinkedFileFullPath.StartsWith(strPrevLocation) Then
+                    ' StartsWith ignores letter case here, as Windows paths do.
+                    If strLinkedFileFullPath.StartsWith(strPrevLocation, StringComparison.OrdinalIgnoreCase) Then
                         strLinkedFileFullPath = strLinkedFileFullPath.Substring(strPrevLocation.Length)
                         ' With prev "D:\Turbo\Old\123\", new parent "D:\Turbo\New\" and ListTxnID
                         ' "123", the link "D:\Turbo\Old\123\a.pdf" becomes
