@@ -36,13 +36,13 @@ Partial Public Class FrmTurboFolderViewer
 
 
             ' The date test runs first, so a record outside the range is rejected before the
-            ' amount text is parsed. Unparsable amount text therefore throws only once a record
+            ' amount text is parsed. Unparsable amount text is therefore only met once a record
             ' inside the date range reaches this point.
             If cbx_Filter_Amount.Checked = True Then
                 ' The text is parsed again for every record checked, using the current culture's
-                ' number format. Empty or non-numeric text throws FormatException out of this
-                ' function rather than hiding or keeping the record.
-                Dim dblFilter As Double = Double.Parse(tbx_Filter_Amount.Text)
+                ' number format. Empty or non-numeric text hides the record.
+                Dim dblFilter As Double
+                If Not Double.TryParse(tbx_Filter_Amount.Text, dblFilter) Then Return False
                 ' Each operator branch returns False on the opposite comparison, so the record is
                 ' kept only when "record amount <operator> typed value" holds. Any operator text
                 ' other than these five leaves the amount unfiltered, and the record passes this
@@ -84,7 +84,8 @@ Partial Public Class FrmTurboFolderViewer
 
 
             If cbx_Filter_Amount.Checked = True Then
-                Dim dblFilter As Double = Double.Parse(tbx_Filter_Amount.Text)
+                Dim dblFilter As Double
+                If Not Double.TryParse(tbx_Filter_Amount.Text, dblFilter) Then Return False
                 If cbb_Filter_AmountComp.Text = "<" Then
                     ' Bills are compared by AmountDue. The other types use TotalAmount, Amount,
                     ' Subtotal, CreditAmount or DepositTotal, so the same typed value is measured
@@ -135,7 +136,8 @@ Partial Public Class FrmTurboFolderViewer
 
 
             If cbx_Filter_Amount.Checked = True Then
-                Dim dblFilter As Double = Double.Parse(tbx_Filter_Amount.Text)
+                Dim dblFilter As Double
+                If Not Double.TryParse(tbx_Filter_Amount.Text, dblFilter) Then Return False
                 If cbb_Filter_AmountComp.Text = "<" Then
                     ' Bill payments by check are compared by their Amount field.
                     If objRet.Amount.GetValue() >= dblFilter Then
@@ -170,7 +172,8 @@ Partial Public Class FrmTurboFolderViewer
 
 
             If cbx_Filter_Amount.Checked = True Then
-                Dim dblFilter As Double = Double.Parse(tbx_Filter_Amount.Text)
+                Dim dblFilter As Double
+                If Not Double.TryParse(tbx_Filter_Amount.Text, dblFilter) Then Return False
                 If cbb_Filter_AmountComp.Text = "<" Then
                     ' Bill payments by credit card are compared by their Amount field.
                     If objRet.Amount.GetValue() >= dblFilter Then
@@ -205,7 +208,8 @@ Partial Public Class FrmTurboFolderViewer
 
 
             If cbx_Filter_Amount.Checked = True Then
-                Dim dblFilter As Double = Double.Parse(tbx_Filter_Amount.Text)
+                Dim dblFilter As Double
+                If Not Double.TryParse(tbx_Filter_Amount.Text, dblFilter) Then Return False
                 If cbb_Filter_AmountComp.Text = "<" Then
                     ' Vendor credits are compared by CreditAmount.
                     If objRet.CreditAmount.GetValue() >= dblFilter Then
@@ -240,7 +244,8 @@ Partial Public Class FrmTurboFolderViewer
 
 
             If cbx_Filter_Amount.Checked = True Then
-                Dim dblFilter As Double = Double.Parse(tbx_Filter_Amount.Text)
+                Dim dblFilter As Double
+                If Not Double.TryParse(tbx_Filter_Amount.Text, dblFilter) Then Return False
                 If cbb_Filter_AmountComp.Text = "<" Then
                     If objRet.TotalAmount.GetValue() >= dblFilter Then
                         Return False
@@ -274,7 +279,8 @@ Partial Public Class FrmTurboFolderViewer
 
 
             If cbx_Filter_Amount.Checked = True Then
-                Dim dblFilter As Double = Double.Parse(tbx_Filter_Amount.Text)
+                Dim dblFilter As Double
+                If Not Double.TryParse(tbx_Filter_Amount.Text, dblFilter) Then Return False
                 Dim dblTotalAmount As Double = objRet.TotalAmount.GetValue()
                 If cbb_Filter_AmountComp.Text = "<" Then
                     If dblTotalAmount >= dblFilter Then
@@ -310,7 +316,8 @@ Partial Public Class FrmTurboFolderViewer
 
             If cbx_Filter_Amount.Checked = True Then
                 'Get the transaction total amount
-                Dim dblFilter As Double = Double.Parse(tbx_Filter_Amount.Text)
+                Dim dblFilter As Double
+                If Not Double.TryParse(tbx_Filter_Amount.Text, dblFilter) Then Return False
                 Dim dblTotalAmount As Double = objRet.TotalAmount.GetValue()
                 If cbb_Filter_AmountComp.Text = "<" Then
                     If dblTotalAmount >= dblFilter Then
@@ -345,7 +352,8 @@ Partial Public Class FrmTurboFolderViewer
             End If
 
             If cbx_Filter_Amount.Checked = True Then
-                Dim dblFilter As Double = Double.Parse(tbx_Filter_Amount.Text)
+                Dim dblFilter As Double
+                If Not Double.TryParse(tbx_Filter_Amount.Text, dblFilter) Then Return False
                 ' Invoices are compared by Subtotal, so the typed value is matched against
                 ' Subtotal and not against a TotalAmount field.
                 Dim dblSubtotal As Double = objRet.Subtotal.GetValue()
@@ -396,7 +404,8 @@ Partial Public Class FrmTurboFolderViewer
             End If
 
             If cbx_Filter_Amount.Checked = True Then
-                Dim dblFilter As Double = Double.Parse(tbx_Filter_Amount.Text)
+                Dim dblFilter As Double
+                If Not Double.TryParse(tbx_Filter_Amount.Text, dblFilter) Then Return False
                 Dim dblTotalAmount As Double = objRet.TotalAmount.GetValue()
                 If cbb_Filter_AmountComp.Text = "<" Then
                     If dblTotalAmount >= dblFilter Then
@@ -431,7 +440,8 @@ Partial Public Class FrmTurboFolderViewer
             End If
 
             If cbx_Filter_Amount.Checked = True Then
-                Dim dblFilter As Double = Double.Parse(tbx_Filter_Amount.Text)
+                Dim dblFilter As Double
+                If Not Double.TryParse(tbx_Filter_Amount.Text, dblFilter) Then Return False
                 Dim dblTotalAmount As Double = objRet.TotalAmount.GetValue()
                 If cbb_Filter_AmountComp.Text = "<" Then
                     If dblTotalAmount >= dblFilter Then
@@ -467,7 +477,8 @@ Partial Public Class FrmTurboFolderViewer
             End If
 
             If cbx_Filter_Amount.Checked = True Then
-                Dim dblFilter As Double = Double.Parse(tbx_Filter_Amount.Text)
+                Dim dblFilter As Double
+                If Not Double.TryParse(tbx_Filter_Amount.Text, dblFilter) Then Return False
                 Dim dblTotalAmount As Double = objRet.TotalAmount.GetValue()
                 If cbb_Filter_AmountComp.Text = "<" Then
                     If dblTotalAmount >= dblFilter Then
@@ -502,9 +513,10 @@ Partial Public Class FrmTurboFolderViewer
             End If
 
             If cbx_Filter_Amount.Checked = True Then
-                ' The text is parsed before the line list is checked, so bad amount text throws
-                ' even for a journal entry that has no lines.
-                Dim dblFilter As Double = Double.Parse(tbx_Filter_Amount.Text)
+                ' The text is parsed before the line list is checked, so bad amount text hides
+                ' even a journal entry that has no lines.
+                Dim dblFilter As Double
+                If Not Double.TryParse(tbx_Filter_Amount.Text, dblFilter) Then Return False
                 'make sure we have journal lines to start checking amounts
                 If objRet.ORJournalLineList IsNot Nothing Then
                     ' When ORJournalLineList is Nothing, the whole amount test is skipped and the
@@ -565,7 +577,8 @@ Partial Public Class FrmTurboFolderViewer
             End If
 
             If cbx_Filter_Amount.Checked = True Then
-                Dim dblFilter As Double = Double.Parse(tbx_Filter_Amount.Text)
+                Dim dblFilter As Double
+                If Not Double.TryParse(tbx_Filter_Amount.Text, dblFilter) Then Return False
                 ' Checks are compared by their Amount field.
                 Dim dblAmount As Double = objRet.Amount.GetValue()
                 If cbb_Filter_AmountComp.Text = "<" Then
@@ -601,7 +614,8 @@ Partial Public Class FrmTurboFolderViewer
             End If
 
             If cbx_Filter_Amount.Checked = True Then
-                Dim dblFilter As Double = Double.Parse(tbx_Filter_Amount.Text)
+                Dim dblFilter As Double
+                If Not Double.TryParse(tbx_Filter_Amount.Text, dblFilter) Then Return False
                 ' Sales tax payment checks are compared by their Amount field.
                 Dim dblAmount As Double = objRet.Amount.GetValue()
                 If cbb_Filter_AmountComp.Text = "<" Then
@@ -636,7 +650,8 @@ Partial Public Class FrmTurboFolderViewer
             End If
 
             If cbx_Filter_Amount.Checked = True Then
-                Dim dblFilter As Double = Double.Parse(tbx_Filter_Amount.Text)
+                Dim dblFilter As Double
+                If Not Double.TryParse(tbx_Filter_Amount.Text, dblFilter) Then Return False
                 ' Deposits are compared by DepositTotal.
                 Dim dblAmount As Double = objRet.DepositTotal.GetValue()
                 If cbb_Filter_AmountComp.Text = "<" Then
@@ -671,7 +686,8 @@ Partial Public Class FrmTurboFolderViewer
             End If
 
             If cbx_Filter_Amount.Checked = True Then
-                Dim dblFilter As Double = Double.Parse(tbx_Filter_Amount.Text)
+                Dim dblFilter As Double
+                If Not Double.TryParse(tbx_Filter_Amount.Text, dblFilter) Then Return False
                 ' Credit card charges are compared by their Amount field.
                 Dim dblAmount As Double = objRet.Amount.GetValue()
                 If cbb_Filter_AmountComp.Text = "<" Then
@@ -706,7 +722,8 @@ Partial Public Class FrmTurboFolderViewer
             End If
 
             If cbx_Filter_Amount.Checked = True Then
-                Dim dblFilter As Double = Double.Parse(tbx_Filter_Amount.Text)
+                Dim dblFilter As Double
+                If Not Double.TryParse(tbx_Filter_Amount.Text, dblFilter) Then Return False
                 ' Credit card credits are compared by their Amount field.
                 Dim dblAmount As Double = objRet.Amount.GetValue()
                 If cbb_Filter_AmountComp.Text = "<" Then
