@@ -126,8 +126,8 @@ Partial Friend Class FrmTxnListSearch
                         objTxnQuery.ORTxnQuery.TxnFilter.ORRefNumberFilter.RefNumberFilter.MatchCriterion.SetValue(QBFC5Lib.ENMatchCriterion.mcEndsWith)
                         objTxnQuery.ORTxnQuery.TxnFilter.ORRefNumberFilter.RefNumberFilter.RefNumber.SetValue(Me.tbx_TxnRefNum.Text)
                     ElseIf Me.cbx_TxnRefOptions.SelectedItem = "Start with..." Then
-                        objTxnQuery.ORTxnQuery.TxnFilter.ORRefNumberFilter.RefNumberFilter.RefNumberFilter.MatchCriterion.SetValue(QBFC5Lib.ENMatchCriterion.mcStartsWith)
-                        objTxnQuery.ORTxnQuery.TxnFilter.ORRefNumberFilter.RefNumberFilter.RefNumberFilter.RefNumber.SetValue(Me.tbx_TxnRefNum.Text)
+                        objTxnQuery.ORTxnQuery.TxnFilter.ORRefNumberFilter.RefNumberFilter.MatchCriterion.SetValue(QBFC5Lib.ENMatchCriterion.mcStartsWith)
+                        objTxnQuery.ORTxnQuery.TxnFilter.ORRefNumberFilter.RefNumberFilter.RefNumber.SetValue(Me.tbx_TxnRefNum.Text)
                     End If
                 End If
                 If Me.cbx_TxnRefDate.Checked = True Then
@@ -570,10 +570,10 @@ Partial Friend Class FrmTxnListSearch
                 If Me.cbx_TxnRefNum.Checked = True Then
                     If Me.cbx_TxnRefOptions.SelectedItem = "Contains..." Then
                         objTxnQuery.ORSalesTaxPaymentCheckQuery.TxnFilterWithItemFilter.ORRefNumberFilter.RefNumberFilter.MatchCriterion.SetValue(QBFC5Lib.ENMatchCriterion.mcContains)
-                        objTxnQuery.ORSalesTaxPaymentCheckQuery.TxnFilterWithItemFilter.ORRefNumberFilter.RefNumber.SetValue(Me.tbx_TxnRefNum.Text)
+                        objTxnQuery.ORSalesTaxPaymentCheckQuery.TxnFilterWithItemFilter.ORRefNumberFilter.RefNumberFilter.RefNumber.SetValue(Me.tbx_TxnRefNum.Text)
                     ElseIf Me.cbx_TxnRefOptions.SelectedItem = "Ends with..." Then
-                        objTxnQuery.ORSalesTaxPaymentCheckQuery.TxnFilterWithItemFilter.ORRefNumberFilter.MatchCriterion.SetValue(QBFC5Lib.ENMatchCriterion.mcEndsWith)
-                        objTxnQuery.ORSalesTaxPaymentCheckQuery.TxnFilterWithItemFilter.ORRefNumberFilter.RefNumber.SetValue(Me.tbx_TxnRefNum.Text)
+                        objTxnQuery.ORSalesTaxPaymentCheckQuery.TxnFilterWithItemFilter.ORRefNumberFilter.RefNumberFilter.MatchCriterion.SetValue(QBFC5Lib.ENMatchCriterion.mcEndsWith)
+                        objTxnQuery.ORSalesTaxPaymentCheckQuery.TxnFilterWithItemFilter.ORRefNumberFilter.RefNumberFilter.RefNumber.SetValue(Me.tbx_TxnRefNum.Text)
                     ElseIf Me.cbx_TxnRefOptions.SelectedItem = "Start with..." Then
                         objTxnQuery.ORSalesTaxPaymentCheckQuery.TxnFilterWithItemFilter.ORRefNumberFilter.RefNumberFilter.MatchCriterion.SetValue(QBFC5Lib.ENMatchCriterion.mcStartsWith)
                         objTxnQuery.ORSalesTaxPaymentCheckQuery.TxnFilterWithItemFilter.ORRefNumberFilter.RefNumberFilter.RefNumber.SetValue(Me.tbx_TxnRefNum.Text)
