@@ -56,7 +56,12 @@ Partial Friend Class FrmTxnListSearch
 			
 			querySessionMgr = New QBFC5Lib.QBSessionManager
 			querySessionMgr.OpenConnection("", "SourceLink")
-			querySessionMgr.BeginSession("", QBFC5Lib.ENOpenMode.omDontCare)
+			Try
+				querySessionMgr.BeginSession("", QBFC5Lib.ENOpenMode.omDontCare)
+			Catch
+				querySessionMgr.CloseConnection()
+				Throw
+			End Try
 			' The flag is set only after BeginSession returns, so the Catch block ends a session
 			' only when one was actually begun.
 			bolConnectionOpen = True
