@@ -461,6 +461,8 @@ Partial Friend Class FrmTxnListSearch
         frmReport.ShowInTaskbar = False
 
         frmReport.ShowDialog(Me)
+        Me.RemoveOwnedForm(frmReport)
+        frmReport.Dispose()
     End Sub
 
     ''' <summary>
