@@ -47,7 +47,7 @@ Partial Class FrmVerifyLink
         Me.lvw_Result.AutoArrange = False
         Me.lvw_Result.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.lvw_Result.GridLines = True
-        Me.lvw_Result.HeaderStyle = System.Windows.Forms.ColumnHeaderStyle.Nonclickable
+        Me.lvw_Result.HeaderStyle = System.Windows.Forms.ColumnHeaderStyle.Clickable
         Me.lvw_Result.HideSelection = False
         Me.lvw_Result.Location = New System.Drawing.Point(8, 8)
         Me.lvw_Result.MultiSelect = False
