@@ -764,8 +764,8 @@ Class GeminiConfig
             .UseInterface = True
             .MultiImage = True
             .KeepImages = True
-            ' HasADF is read once here, before the saved scanner is selected below. If that
-            ' selection changes the device, UseADF is not read again.
+            ' HasADF is read here, before the saved scanner is selected below. If that
+            ' selection changes the device, UseADF is read again for it.
             .UseADF = .HasADF
         End With
 
@@ -782,6 +782,7 @@ Class GeminiConfig
                     ' Reads the index through the getter again; this is the same value as
                     ' intPosition.
                     objTwain.CurrentDevice = GetSelectedScannerIndex()
+                    objTwain.UseADF = objTwain.HasADF
                 End If
             End If
         End If
