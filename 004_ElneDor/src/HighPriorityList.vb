@@ -7,6 +7,7 @@ Class HighPriorityList
 
     Private lstMyNoteList As ArrayList      ' The ArrayList to store HighPriorityMyNoteItem objects.
     Private strFileName As String           ' The file name for this list object
+    Private blnReadFailed As Boolean        ' True when the last read did not finish, so the list is partial
 
     ' The Constructor
     Public Sub New()
@@ -30,7 +31,7 @@ Class HighPriorityList
         ' Duplicates are judged by TxnORListID alone. Adding an existing ID keeps the stored note
         ' and does not write.
         Dim index As Integer = SearchIndexFromList(objMyNote.getTxnListID())
-        If index < 0 Then             ' Item doesn's exist yet in the list. Add it in.
+        If index < 0 AndAlso Not blnReadFailed Then             ' Item doesn's exist yet in the list. Add it in.
             lstMyNoteList.Add(objMyNote)
             WriteMyNoteListIntoXmlFile()
         End If
@@ -42,7 +43,7 @@ Class HighPriorityList
         ' Get the arraylist from the existing file
         ReadMyNoteListFromXmlFile()
         Dim index As Integer = SearchIndexFromList(TxnORListID)
-        If index >= 0 Then
+        If index >= 0 AndAlso Not blnReadFailed Then
             lstMyNoteList.RemoveAt(index)
             WriteMyNoteListIntoXmlFile()
             Return True
@@ -161,6 +162,7 @@ Class HighPriorityList
 
         Try
             lstMyNoteList = New ArrayList(10)
+            blnReadFailed = False
 
             ' A missing file means an empty list, not an error.
             If Not File.Exists(Callback.strNewMyNotePath & "HotList.xml") Then
@@ -227,12 +229,14 @@ Class HighPriorityList
             ' Close the XmlTextReader
             objXmlTextReader.Close()
         Catch ioe
+            blnReadFailed = True
             ShowNoticeWindow("Cannot access the file. Please try again. [HPL-211]")
             If Not objXmlTextReader Is Nothing Then
                 objXmlTextReader.Close()
             End If
             Exit Sub
         Catch exp
+            blnReadFailed = True
             ShowLargeNoticeWindow("Unexpected error occurred. [HPL-212]" & Chr(13) & Chr(10) & exp.Message)
             If Not objXmlTextReader Is Nothing Then
                 objXmlTextReader.Close()
