@@ -223,7 +223,7 @@ Friend Class ListOfLinkedItems
 
     Public Function RemoveItemLink(ByVal intIndex As Integer) As Boolean
 
-        If intIndex > GetNumberofFiles() Then
+        If intIndex >= GetNumberofFiles() Then
 
             RemoveItemLink = False
 
@@ -248,7 +248,7 @@ Friend Class ListOfLinkedItems
     'Get method
     Public Function GetItemType(ByVal intIndex As Integer) As LinkType
 
-        If intIndex > Me.GetNumberofFiles() Then
+        If intIndex >= Me.GetNumberofFiles() Then
             GetItemType = LinkType._Unknown_
 
         Else
@@ -278,7 +278,7 @@ Friend Class ListOfLinkedItems
 
 
     Public Function GetFullPath(ByVal intIndex As Integer) As String
-        If intIndex > Me.GetNumberofFiles() Then
+        If intIndex >= Me.GetNumberofFiles() Then
 
             GetFullPath = ""
 
@@ -386,6 +386,7 @@ Friend Class ListOfLinkedItems
             Dim intStringLengthInPixel As Integer
             objGraphics = objLinkLabel.CreateGraphics()
             sizeString = objGraphics.MeasureString(tempStr, objLinkLabel.Font())
+            objGraphics.Dispose()
             intStringLengthInPixel = CInt(sizeString.Width())
 
 
@@ -397,6 +398,7 @@ Friend Class ListOfLinkedItems
                 Dim intStrWidthInPixel As Integer
                 objGraph = objLinkLabel.CreateGraphics()
                 sizeStr = objGraph.MeasureString("..", objLinkLabel.Font())
+                objGraph.Dispose()
                 ' This is the width left after room for "..". For a 100 px label where ".." is 8
                 ' px, the limit is 92 px.
                 Dim intLimitWidth As Integer = objLinkLabel.Width - CInt(sizeStr.Width())
@@ -404,7 +406,7 @@ Friend Class ListOfLinkedItems
                 i = 0
 
 
-                ' The width starts at 0, so the loop runs at least once. The whole name is wider
+                ' The width starts at 0, so the loop runs when the limit is above 0. The whole name is wider
                 ' than the label, so some prefix reaches the limit before i passes the name's
                 ' length.
                 While intStrWidthInPixel < intLimitWidth
@@ -417,6 +419,7 @@ Friend Class ListOfLinkedItems
 
                     objGraph1 = objLinkLabel.CreateGraphics()
                     sizeStr1 = objGraph1.MeasureString(tempStr.Substring(0, i), objLinkLabel.Font())
+                    objGraph1.Dispose()
                     intStrWidthInPixel1 = CInt(sizeStr1.Width())
 
                     intStrWidthInPixel = intStrWidthInPixel1
@@ -426,13 +429,15 @@ Friend Class ListOfLinkedItems
 
                 ' i - 1 drops the character that reached the limit. If the first 12 characters
                 ' measure 93 px against a 92 px limit, 11 characters are kept.
-                tempStr = tempStr.Substring(0, i - 1) & ".."
+                tempStr = tempStr.Substring(0, Math.Max(i - 1, 0)) & ".."
 
                 ' Single dots are added while one more still measures under the label width, so
                 ' the result ends in two or more dots.
-                Do While CInt(objLinkLabel.CreateGraphics().MeasureString(tempStr & ".", objLinkLabel.Font()).Width()) < objLinkLabel.Width
-                    tempStr = tempStr & "."
-                Loop
+                Using objGraph2 As System.Drawing.Graphics = objLinkLabel.CreateGraphics()
+                    Do While CInt(objGraph2.MeasureString(tempStr & ".", objLinkLabel.Font()).Width()) < objLinkLabel.Width
+                        tempStr = tempStr & "."
+                    Loop
+                End Using
 
                 GetShortFileName = tempStr
 
@@ -508,7 +513,7 @@ Friend Class ListOfLinkedItems
 
     'get full Path out of removed list
     Public Function GetRemovedFileFullPath(ByVal intIndex As Integer) As String
-        If intIndex > Me.GetNumberOfRemovedItems() Then
+        If intIndex >= Me.GetNumberOfRemovedItems() Then
             Return ""
         Else
             ' Entries are in the order the links were removed.
@@ -524,7 +529,7 @@ Friend Class ListOfLinkedItems
     ''' one of them.
     ''' </summary>
     Public Function SetAfterSaveOption(ByVal intIndex As Integer, ByVal enmAfterSaveOption As AfterSaveOption, ByVal strSaveLDestination As String) As Boolean
-        If intIndex > Me.GetNumberofFiles() Then
+        If intIndex >= Me.GetNumberofFiles() Then
             SetAfterSaveOption = False
         Else
 
