@@ -87,6 +87,7 @@ Partial Public Class MultiFilePrint
 
             If diagResult = DialogResult.OK Then
                 printProgress = New FrmPrintProgressDiaglog(arrFileList.Count())
+                printProgress.btn_Abort.Visible = bolShowAbortButton
                 printProgress.TopMost = True
                 printProgress.TopMost = False
                 printProgress.Visible = True
@@ -136,7 +137,9 @@ Partial Public Class MultiFilePrint
         Try
             ' Draws at the page's top-left corner at the image's own size, with no scaling,
             ' always on a single page.
-            ev.Graphics.DrawImage(Image.FromFile(strCurrFile), 0, 0)
+            Using img As Image = Image.FromFile(strCurrFile)
+                ev.Graphics.DrawImage(img, 0, 0)
+            End Using
             ev.HasMorePages = False
         Catch Ex As Exception
             ShowNoticeWindow("[MFP-221]" & vbCrLf & _
