@@ -328,8 +328,8 @@ Friend Class QBRecordItem
             strResult = strResult + "Total Amount: $" + GetMisFieldThree()
         ElseIf Me.cenmQBRecordMode = QBWorkHelper.QBRecordType.SalesOrder Then
             strResult = (strResult + "Customer Name: " + GetEntityName()) + vbNewLine
-            strResult = strResult + "Invoice Number: " + GetMisFieldOne() + vbNewLine
-            strResult = strResult + "Invoice Date: " + GetMisFieldTwo() + vbNewLine
+            strResult = strResult + "Sales Order Number: " + GetMisFieldOne() + vbNewLine
+            strResult = strResult + "Sales Order Date: " + GetMisFieldTwo() + vbNewLine
             strResult = strResult + "Total Amount: $" + GetMisFieldThree()
         ElseIf Me.cenmQBRecordMode = QBWorkHelper.QBRecordType.Check Then
             strResult = (strResult + "Payee Name: " + GetEntityName()) + vbNewLine
