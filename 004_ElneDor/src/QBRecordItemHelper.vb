@@ -1251,7 +1251,9 @@ Friend Module QBRecordItemHelper
             ' not guaranteed to give the same number across .NET runtimes or between 32-bit and
             ' 64-bit processes, so an ID made here should not be stored and matched against one
             ' made in a different process type.
-            QBRObj.SetListTxnID(companyRet.CompanyName.GetValue.GetHashCode.ToString)
+            If companyRet.CompanyName IsNot Nothing Then
+                QBRObj.SetListTxnID(companyRet.CompanyName.GetValue.GetHashCode.ToString)
+            End If
 
 
             If companyRet.DataExtRetList Is Nothing Then
