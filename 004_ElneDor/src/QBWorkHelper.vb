@@ -1912,7 +1912,7 @@ Module QBWorkHelper
                             End If
 
                             ' Calculate the amount
-                            Dim qty As Integer
+                            Dim qty As Double
                             Dim rate As Double
                             Dim markup As Double
                             If orQBRecordRet.EstimateLineRet.Quantity Is Nothing Then
@@ -1942,9 +1942,8 @@ Module QBWorkHelper
 
                             ' The markup is added once per line, not once per unit. A missing rate
                             ' or markup counts as 0. Example: quantity 3, rate 25.00 and markup
-                            ' 5.00 give 80.00. qty is an Integer, so a fractional quantity is
-                            ' rounded half to even before it is multiplied: 2.5 becomes 2 and 3.5
-                            ' becomes 4.
+                            ' 5.00 give 80.00. qty is a Double, so a fractional quantity such as
+                            ' 2.5 is multiplied as it is.
                             Dim lineTotal As Double = qty * rate + markup
                             itemTotal.Add(FormatCurrency(lineTotal.ToString))
                         End If
@@ -2667,12 +2666,9 @@ Module QBWorkHelper
             Callback.ChangeTheBlockStatus(False)
             objQBSession.EndSession()
             objQBSession.CloseConnection()
-            ' From here on the session is closed. The change flag below is cleared as soon as
-            ' DoRequests returns, whatever statuses follow.
+            ' From here on the session is closed. The change flag is cleared only when no
+            ' failing status is found below.
             bolIsTrouble = False
-
-            ' Reset the change flag
-            objListOfLinkedFile.SetEverChanged(False)
 
             ' Error message if status is not zero.
             If Not objQBResponseSet.ResponseList Is Nothing Then
@@ -2700,6 +2696,9 @@ Module QBWorkHelper
                 Next
             End If
 
+            ' Reset the change flag
+            objListOfLinkedFile.SetEverChanged(False)
+
             Return ResultType.NoError
 
         Catch ex As Exception
@@ -2719,7 +2718,7 @@ Module QBWorkHelper
             End If
         End Try
 
-        Return ResultType.NoError
+        Return ResultType._Unknown_
 
     End Function
 
@@ -2778,13 +2777,6 @@ Module QBWorkHelper
                 Dim strFinalLink As String = STR_DUMMY_PREFIX & "|" & "1" & "|"
                 objDataExtAdd.DataExtValue.SetValue(strFinalLink)
                 Call AppendDataExtAdd(objDataExtAdd, objQBRecordItem)
-
-                ' To revised the number file list in the SubListview
-                objListOfLinkedFile.SetMaxLinkNumber(1)
-                ' A max of 1 and IsThereDataExt True make the next SaveLinkedFiles modify slot 01
-                ' rather than add it a second time. Example: three links then modify slot 01 and
-                ' add slots 02 and 03.
-                objQBRecordItem.SetIsThereDataExt(True)
             End If
 
             Callback.ChangeTheBlockStatus(True)
@@ -2793,9 +2785,6 @@ Module QBWorkHelper
             objQBSession.EndSession()
             objQBSession.CloseConnection()
             bolIsTrouble = False
-
-            ' Reset the change flag
-            objListOfLinkedFile.SetEverChanged(False)
 
             ' Error message if status is not zero.
             If Not objQBResponseSet.ResponseList Is Nothing Then
@@ -2820,6 +2809,18 @@ Module QBWorkHelper
                 Next
             End If
 
+            ' Reset the change flag
+            objListOfLinkedFile.SetEverChanged(False)
+
+            If Not objQBRecordItem.GetIsThereDataExt Then
+                ' To revised the number file list in the SubListview
+                objListOfLinkedFile.SetMaxLinkNumber(1)
+                ' A max of 1 and IsThereDataExt True make the next SaveLinkedFiles modify slot 01
+                ' rather than add it a second time. Example: three links then modify slot 01 and
+                ' add slots 02 and 03.
+                objQBRecordItem.SetIsThereDataExt(True)
+            End If
+
             Return ResultType.NoError
 
         Catch ex As Exception
@@ -2839,7 +2840,7 @@ Module QBWorkHelper
             End If
         End Try
 
-        Return ResultType.NoError
+        Return ResultType._Unknown_
 
     End Function
 
@@ -3111,7 +3112,7 @@ Module QBWorkHelper
 
     ''' <summary>
     ''' Asks QuickBooks to open the record's own window. The wait window is shown first and closed
-    ''' on every exit: the two early exits, the normal end and the Catch.
+    ''' on every exit: the early exits, the normal end and the Catch.
     ''' </summary>
     Friend Sub ShowQBRecordInQuickBooks(ByVal objQBRecordItem As QBRecordItem)
         Dim objQBSession As QBFC5Lib.QBSessionManager = Nothing
@@ -3295,6 +3296,14 @@ Module QBWorkHelper
                 objQBRequest.TxnDisplayModType.SetValue(QBFC5Lib.ENTxnDisplayModType.tdmtVendorCredit)
                 objQBRequest.TxnID.SetValue(objQBRecordItem.GetListTxnID)
 
+            Else
+                objQBSession.EndSession()
+                objQBSession.CloseConnection()
+                bolConnectionOpen = False
+                objDlg_Wait.Visible = False
+                objDlg_Wait.Close()
+                ShowNoticeWindow("SourceLink does not support viewing this record in QuickBooks.")
+                Exit Sub
             End If
 
             Dim objQBResponseSet As QBFC5Lib.IMsgSetResponse = objQBSession.DoRequests(objQBRequestSetMessage)
