@@ -421,7 +421,6 @@ Friend Class TurboFolderHelper
             Dim strParentFolder As String = ""
             If objQBRecordItem.GetRootEntityListID.Length > 0 Then
                 strParentFolder = Me.GetCustomerFolderPath + objQBRecordItem.GetRootEntityListID() + "\"
-                Me.CheckExistanceAndCreate(strParentFolder)
                 strParentFolder = strParentFolder + objQBRecordItem.GetEntityListID() + "\"
             Else
                 If objQBRecordItem.GetEntityName.Length = 0 Then
