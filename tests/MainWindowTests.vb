@@ -208,7 +208,7 @@ Public Class MainWindowTests
 #Region "Rules and branches the jobs rest on"
 
     ' Verify: without mapping rules there are no mapped columns and no fix; with unsaved changes the fix asks
-    ' to save them first, and Cancel fixes nothing.
+    ' to save them first: Cancel fixes nothing, Save saves and then fixes the same record.
     <Fact>
     Public Sub Verify_NoRulesNoFix_UnsavedChangesAskFirstAndCancelFixesNothing()
         Using objDriver As New DialogDriver
@@ -232,7 +232,11 @@ Public Class MainWindowTests
             objMain.menuItem_Link_Verify.PerformClick()
             Assert.Equal("Would you like to save change(s) in SourceLink?", lstSaid.Last())
             Assert.Equal({"C|2|docs\a.txt", "E|2|old\a.txt"}, Stored("InvoiceRet", "1A-1"))
-            objDriver.On("FrmCallee", Answer("btnNo"))
+            ' Slot 2, after the "E" slot, keeps its old value unread.
+            objDriver.On("FrmVerifyLink", Sub(f) CType(f, FrmVerifyLink).btn_LinkFix.PerformClick()).On("FrmCallee", Answer("btnYes")).On("FrmSmallNotice", Answer("btn_OK"))
+            objDriver.On("FrmVerifyLink", Sub(f) CType(f, FrmVerifyLink).btn_Close.PerformClick())
+            objMain.menuItem_Link_Verify.PerformClick()
+            Assert.Equal({"E|2|docs\a.txt", "E|2|old\a.txt"}, Stored("InvoiceRet", "1A-1"))
             AddInHost.CloseForms()
             Assert.Equal(0, objDriver.Pending)
         End Using
