@@ -47,16 +47,18 @@ Public Class SubscribeTests
     End Sub
 
     ' Another program's subscription under the add-in's subscriber ID is not dropped, so the add fails and
-    ' QuickBooks' status message is shown.
+    ' QuickBooks' status message is shown; no subscription mode is written.
     <Fact>
     Public Sub Main_WhenTheSubscriptionRequestFails_ShowsQuickBooksMessage()
         Dim strFile As String = TestHost.UseQuickBooks("15.0")
         TestHost.RunProgram("Subscribe.exe")
         File.WriteAllText(strFile, File.ReadAllText(strFile).Replace("<AppName>SourceLink</AppName>", "<AppName>Other</AppName>"))
+        Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree("Software\Personable", False)
         Dim strSeen As String() = TestHost.RunProgram("Subscribe.exe").Split({"MsgBox: "}, StringSplitOptions.RemoveEmptyEntries)
         Assert.Equal(3, strSeen.Length)
         Assert.Contains("already has a subscription", strSeen(2))
         Assert.DoesNotContain("<AppName>SourceLink</AppName>", File.ReadAllText(strFile))
+        Assert.Null(TestHost.SubscriptionMode())
     End Sub
 
 #End Region
