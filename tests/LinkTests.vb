@@ -227,8 +227,8 @@ Public Class LinkTests
     End Sub
 
     ' E12 rests on: with TurboFolder on, a save moves or copies the linked files into the record's own folder
-    ' of the TurboFolder tree under their own names (one picked from another folder too), and a link
-    ' removed from there goes to its Recycle Bin.
+    ' of the TurboFolder tree under their own names (one picked from another folder too) or the customized
+    ' name set, and a link removed from there goes to its Recycle Bin.
     <Fact>
     Public Sub Save_TurboFolder_MovesOrCopiesIntoTheRecordsFolder()
         Files("a.pdf", "b.txt")
@@ -258,6 +258,12 @@ Public Class LinkTests
         Menu(objWindow, "Save and New")
         Assert.Equal({"TF\company.xml\Recycle Bin\a.pdf", strRecordFolder & "b.txt", strRecordFolder & "c.txt", "b.txt", "company.xml"},
                      Directory.GetFiles(AddInHost.CompanyFolder(), "*", SearchOption.AllDirectories).Select(Function(s) s.Substring(AddInHost.CompanyFolder().Length + 1).Replace("/", "\")).Where(Function(s) Not s.EndsWith(".dat")).OrderBy(Function(s) s, StringComparer.Ordinal))
+        Files("d.txt")
+        objConfig.AfterLinkAutoChange = 3 ' CustomizedName
+        objWindow = Open("Linked2005", Window("List", "Vendor", "80000010-1"))
+        AddFiles(objWindow, "d.txt")
+        Menu(objWindow, "Save and New")
+        Assert.Equal({"LinkedFile01=C|3|" & strRecordFolder & "Vendor_NoRefNum_1.txt", "LinkedFile02=C|3|" & strRecordFolder & "Vendor_NoRefNum_2.txt", "LinkedFile03=E|3|" & strRecordFolder & "Vendor_NoRefNum_3.txt"}, Stored("VendorRet"))
         Assert.Equal(0, objDriver.Pending)
     End Sub
 
