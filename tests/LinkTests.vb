@@ -268,7 +268,7 @@ Public Class LinkTests
     End Sub
 
     ' E12 rests on: a user without permission to change the company file is told so; nothing is written
-    ' and the links stay in the window.
+    ' and the links stay in the window, unsaved, so closing asks about them.
     <Fact>
     Public Sub Save_WithoutPermission_IsRefused()
         Files("a.pdf")
@@ -281,7 +281,9 @@ Public Class LinkTests
         Assert.Equal({"Insufficient permission to modify this record in QuickBooks." & vbCrLf & vbCrLf & "Please contact your QuickBooks admin to verify the permission setting of the current user." & vbCrLf}, lstSaid)
         Assert.Empty(Stored("InvoiceRet"))
         Assert.Equal({"Invoice", "1/10", "a.pdf [icon]"}, Shown(objWindow).Where(Function(s, i) i = 0 OrElse i >= 4))
-        Discard()
+        Answer("FrmCallee", "btnNo")
+        AddInHost.CloseForms()
+        Assert.Equal("Would you like to save change(s) before closing SourceLink?", lstSaid.Last())
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
