@@ -8,10 +8,6 @@ Imports System.Windows.Forms
 Partial Friend Class FrmMainWindow
 	Inherits System.Windows.Forms.Form
 
-    <DllImport("user32.dll", EntryPoint:="DestroyIcon")> _
-    Private Shared Function DestroyShellIcon(ByVal hIcon As IntPtr) As Boolean
-    End Function
-
     'This method create a new outlook email with all selected files.
     'If attachRecord is true then the exported file of the transaction will be attached as well.
     Private Sub DoCreateEmailWithSelectedLinks(ByVal attachRecord As Boolean)
@@ -302,7 +298,7 @@ Partial Friend Class FrmMainWindow
                             ' of its own.
                             frmProperties.pbx_Icon.Image = imgIcon.ToBitmap()
                             imgIcon.Dispose()
-                            DestroyShellIcon(shFile.hIcon)
+                            DestroyIcon(shFile.hIcon)
                             Dim infoFile As New System.IO.FileInfo(replacedPath)
                             frmProperties.lbl_Created.Text = GetAdjustedShortString(infoFile.CreationTime.ToString, frmProperties.lbl_Created)
                             frmProperties.ToolTip_Info.SetToolTip(frmProperties.lbl_Created, infoFile.CreationTime.ToString)

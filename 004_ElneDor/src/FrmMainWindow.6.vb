@@ -170,10 +170,6 @@ Partial Friend Class FrmMainWindow
         End Try
     End Sub
 
-    <DllImport("user32.dll")>
-    Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
-    End Function
-
     Private Function GetAdjustedShortString(ByVal strTemp As String, ByVal objListView As System.Windows.Forms.ListView, ByVal intMaxLength As Integer) As String
         '   Returns a string with limited width which is fitted in the listview
         Using g As System.Drawing.Graphics = CreateGraphics()

@@ -92,6 +92,7 @@ Partial Friend Class FrmMainWindow
     ''' may not survive the call.
     ''' </summary>
     Private Declare Ansi Function SHGetFileInfo Lib "shell32.dll" (ByVal pszPath As String, ByVal dwFileAttributes As Integer, ByRef psfi As SHFILEINFO, ByVal cbFileInfo As Integer, ByVal uFlags As Integer) As IntPtr
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
 
     ''' <summary>
     ''' Each argument is an Object converted at run time, so a value that cannot become an Integer

@@ -426,10 +426,6 @@ Partial Public Class FrmTurboFolderViewer
     '****************************************************************************************
   End Sub
 
-  <DllImport("user32.dll")> _
-  Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
-  End Function
-
   Private Function GetFileName(ByVal strFullPath As String) As String
     Dim arrFileName() As String = strFullPath.Split(New Char() {"\"c, "/"c})
     ' Returns the text after the last backslash. For example, "P:\Docs\bill.pdf" gives "bill.pdf";

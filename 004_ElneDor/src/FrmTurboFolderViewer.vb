@@ -21,6 +21,7 @@ Partial Public Class FrmTurboFolderViewer
     ''' belongs to the caller and must be released with DestroyIcon.
     ''' </summary>
     Private Declare Ansi Function SHGetFileInfo Lib "shell32.dll" (ByVal pszPath As String, ByVal dwFileAttributes As Integer, ByRef psfi As FrmMainWindow.SHFILEINFO, ByVal cbFileInfo As Integer, ByVal uFlags As Integer) As IntPtr
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
 
 #Region "Variables"
     'Variable to hold the Column Sorter
