@@ -926,8 +926,6 @@ Namespace QBFC5Lib
     End Interface
 
     Public Interface IORRefNumberFilter
-        ReadOnly Property MatchCriterion As IQBENMatchCriterionType
-        ReadOnly Property RefNumber As IQBStringType
         ReadOnly Property RefNumberFilter As IRefNumberFilter
     End Interface
 
@@ -1210,7 +1208,6 @@ Namespace QBFC5Lib
     End Interface
 
     Public Interface IRefNumberFilter
-        ReadOnly Property RefNumberFilter As IRefNumberFilter
         ReadOnly Property MatchCriterion As IQBENMatchCriterionType
         ReadOnly Property RefNumber As IQBStringType
     End Interface

@@ -150,7 +150,7 @@ Namespace QBFC5Lib
                 Return Kid("BankAccountRef")
             End Get
         End Property
-        Public ReadOnly Property RefNumber As IQBStringType Implements IBillPaymentCheckRet.RefNumber, IBillPaymentCreditCardRet.RefNumber, IBillRet.RefNumber, ICheckRet.RefNumber, ICreditCardChargeRet.RefNumber, ICreditCardCreditRet.RefNumber, ICreditMemoRet.RefNumber, IEstimateRet.RefNumber, IInventoryAdjustmentRet.RefNumber, IInvoiceRet.RefNumber, IItemReceiptRet.RefNumber, IJournalEntryRet.RefNumber, IORRefNumberFilter.RefNumber, IPurchaseOrderRet.RefNumber, IReceivePaymentRet.RefNumber, IRefNumberFilter.RefNumber, ISalesOrderRet.RefNumber, ISalesReceiptRet.RefNumber, ISalesTaxPaymentCheckRet.RefNumber, IVendorCreditRet.RefNumber
+        Public ReadOnly Property RefNumber As IQBStringType Implements IBillPaymentCheckRet.RefNumber, IBillPaymentCreditCardRet.RefNumber, IBillRet.RefNumber, ICheckRet.RefNumber, ICreditCardChargeRet.RefNumber, ICreditCardCreditRet.RefNumber, ICreditMemoRet.RefNumber, IEstimateRet.RefNumber, IInventoryAdjustmentRet.RefNumber, IInvoiceRet.RefNumber, IItemReceiptRet.RefNumber, IJournalEntryRet.RefNumber, IPurchaseOrderRet.RefNumber, IReceivePaymentRet.RefNumber, IRefNumberFilter.RefNumber, ISalesOrderRet.RefNumber, ISalesReceiptRet.RefNumber, ISalesTaxPaymentCheckRet.RefNumber, IVendorCreditRet.RefNumber
             Get
                 Return Val("RefNumber")
             End Get
@@ -664,7 +664,7 @@ Namespace QBFC5Lib
                 Return New QBList(Me, "*")
             End Get
         End Property
-        Public ReadOnly Property MatchCriterion As IQBENMatchCriterionType Implements INameFilter.MatchCriterion, IORRefNumberFilter.MatchCriterion, IRefNumberFilter.MatchCriterion
+        Public ReadOnly Property MatchCriterion As IQBENMatchCriterionType Implements INameFilter.MatchCriterion, IRefNumberFilter.MatchCriterion
             Get
                 Return Val("MatchCriterion")
             End Get
@@ -924,7 +924,7 @@ Namespace QBFC5Lib
                 Return Val("Rate")
             End Get
         End Property
-        Public ReadOnly Property RefNumberFilter As IRefNumberFilter Implements IORRefNumberFilter.RefNumberFilter, IRefNumberFilter.RefNumberFilter
+        Public ReadOnly Property RefNumberFilter As IRefNumberFilter Implements IORRefNumberFilter.RefNumberFilter
             Get
                 Return Kid("RefNumberFilter")
             End Get
