@@ -1,4 +1,0 @@
-Partial Class FrmConfiguration
-    Inherits System.Windows.Forms.Form
-
-End Class
