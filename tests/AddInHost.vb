@@ -2,19 +2,19 @@ Imports System.IO
 Imports System.Linq
 Imports System.Reflection
 
-' The host's side of the add-in (004) for its tests: a Callback created as QuickBooks creates it, put past
+' The host's side of the add-in (ElneDor) for its tests: a Callback created as QuickBooks creates it, put past
 ' the licence gate, and the event XML QuickBooks hands it for the company file the stand-in has open.
 Friend Module AddInHost
 
     ''' <summary>A Callback in the state the licence gate in inform leaves after a valid licence: the gate's own
-    ''' fields set from the test. QuickBooks (2005) is installed with the add-in subscribed (the mode 002 leaves),
+    ''' fields set from the test. QuickBooks (2005) is installed with the add-in subscribed (the mode Subscribe leaves),
     ''' and a fresh copy of the sample company file is open.</summary>
     Friend Function NewAddInPastTheGate() As ElneDor.Callback
         UseSubscribedQuickBooks()
         Return PastTheGate(New ElneDor.Callback)
     End Function
 
-    ''' <summary>QuickBooks 2005 with the add-in subscribed (the mode 002 leaves) and the scanner control
+    ''' <summary>QuickBooks 2005 with the add-in subscribed (the mode Subscribe leaves) and the scanner control
     ''' registered through the regsvr32 stand-in; returns the fresh company file.</summary>
     Friend Function UseSubscribedQuickBooks() As String
         Dim strFile As String = TestHost.UseQuickBooks("15.0")

@@ -3,7 +3,7 @@ Imports System.Linq
 Imports System.Xml.Linq
 Imports Xunit
 
-' 004_ElneDor, the add-in: started as QuickBooks starts it (a Callback, then inform with event XML).
+' ElneDor, the add-in: started as QuickBooks starts it (a Callback, then inform with event XML).
 Public Class ElneDorTests
 
     ' The licence gate in inform stays in force. Started as the README starts the host example, the licence
@@ -13,7 +13,7 @@ Public Class ElneDorTests
     Public Sub HostExample_LicenceRefused_ShowsTheTrialDialogAndSetsUpNothing()
         Dim strFile As String = AddInHost.UseSubscribedQuickBooks()
         Dim strBefore As String = File.ReadAllText(strFile)
-        Dim strEvent As String = Path.Combine(TestHost.strRoot, "004_ElneDor", "example", "events", "linked2005-invoice.xml")
+        Dim strEvent As String = Path.Combine(TestHost.strRoot, "ElneDor", "example", "events", "linked2005-invoice.xml")
         Dim strSeen As String = TestHost.RunProgram("ElneDorHost.exe", "Exit", "OK", "--", strEvent)
         Assert.Equal({"Form: ActivationMain", "Form: FrmLargeNotice"}, strSeen.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(s) s.Trim()))
         Assert.Equal(strBefore, File.ReadAllText(strFile))

@@ -4,7 +4,7 @@ Imports System.Reflection
 Imports System.Xml.Linq
 Imports Xunit
 
-' 004_ElneDor, linking files to a QuickBooks record in the main window (E2, E4, E9-E12): the host's events
+' ElneDor, linking files to a QuickBooks record in the main window (E2, E4, E9-E12): the host's events
 ' handed to a Callback past the licence gate, the windows driven as a user drives them, against a fresh copy
 ' of the stand-in's sample company file.
 Public Class LinkTests

@@ -6,7 +6,7 @@ Imports ElneDor
 Imports Microsoft.Win32
 Imports Xunit
 
-' 004_ElneDor's main window (E14-E17, E20-E22): a record opened from the host's Linked2005 event on a fresh
+' ElneDor's main window (E14-E17, E20-E22): a record opened from the host's Linked2005 event on a fresh
 ' copy of the sample company file, behind the licence gate, then driven through the window's menus.
 Public Class MainWindowTests
 

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports MelveRo
 Imports Xunit
 
-' 005_MelveRo against the ASPLock stand-in, which refuses every licence and activation. Dialogs and
+' MelveRo against the ASPLock stand-in, which refuses every licence and activation. Dialogs and
 ' message boxes are answered by DialogDriver. On this machine Environment.OSVersion is the Linux
 ' kernel's (6.x), which PlatformType does not know, so the forms' Activate buttons stop at
 ' "Incorrect Platform"; the checks behind that (CD key, server code, the activation calls) are

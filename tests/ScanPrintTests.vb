@@ -3,7 +3,7 @@ Imports System.Linq
 Imports System.Reflection
 Imports Xunit
 
-' 004_ElneDor's main window: E13 scan a page in (the TwainControlX stand-in: one flatbed, blank pages,
+' ElneDor's main window: E13 scan a page in (the TwainControlX stand-in: one flatbed, blank pages,
 ' $SCANNER_SHEETS a scan) and E18 print the summary and print all (CUPS's PDF printer: pages land in ~/PDF).
 Public Class ScanPrintTests
 

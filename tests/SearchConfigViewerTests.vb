@@ -5,7 +5,7 @@ Imports System.Xml.Linq
 Imports ElneDor
 Imports Xunit
 
-' 004_ElneDor from the host's menu events, behind the licence gate: quick search (E3, Linked2004), settings
+' ElneDor from the host's menu events, behind the licence gate: quick search (E3, Linked2004), settings
 ' (E6, Config) and the TurboFolder viewer (E7, TFViewer), on a fresh copy of the sample company file.
 Public Class SearchConfigViewerTests
     Implements IDisposable

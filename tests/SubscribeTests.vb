@@ -3,12 +3,12 @@ Imports System.Linq
 Imports System.Xml.Linq
 Imports Xunit
 
-' 002_Subscribe runs from its own Main in a child process (FrmMain ends the process with End), against the
+' Subscribe runs from its own Main in a child process (FrmMain ends the process with End), against the
 ' QuickBooks stand-in: the company file the subscriptions go into and the install keys in the registry.
 Public Class SubscribeTests
 
     ' S1: QuickBooks 2005 is installed and the add-in was subscribed before; Main drops that subscription and
-    ' subscribes again: every list and transaction type, the File menu with the tags 004 answers, company
+    ' subscribes again: every list and transaction type, the File menu with the tags ElneDor answers, company
     ' open and close, and the 2005 mode in the registry.
     <Fact>
     Public Sub Main_SubscribesTheAddInForQuickBooks2005()

@@ -2,10 +2,10 @@ Imports System.IO
 Imports Microsoft.Win32
 Imports Xunit
 
-' 003_Unsubscribe runs from its own Main in a child process, against the QuickBooks stand-in.
+' Unsubscribe runs from its own Main in a child process, against the QuickBooks stand-in.
 Public Class UnsubscribeTests
 
-    ' U1: after 002_Subscribe subscribed the add-in, Main takes the three subscriptions off and resets the
+    ' U1: after Subscribe subscribed the add-in, Main takes the three subscriptions off and resets the
     ' mode to None, with no message.
     <Fact>
     Public Sub Main_TakesTheSubscriptionsOff()

@@ -1,4 +1,4 @@
-/* Stand-in for ASPLock.dll, the native licence library that 005_MelveRo's ManagedASPLock calls and
+/* Stand-in for ASPLock.dll, the native licence library that MelveRo's ManagedASPLock calls and
    that can't be had here. MelveRo.vbproj builds it with gcc as libASPLock.so; MelveRo.dll.config
    maps ASPLock.dll to it. It holds no licence and grants none: no setting, date, file or argument
    makes it accept.

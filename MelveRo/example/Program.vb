@@ -1,4 +1,4 @@
-' Validates the licence as 004_ElneDor's Callback does and prints the outcome.
+' Validates the licence as ElneDor's Callback does and prints the outcome.
 ' Argument "Server" validates the server edition (Server_Valid), otherwise the desktop one.
 Module Program
     <STAThread()> _
