@@ -748,10 +748,8 @@ Public Class Callback
                 ShowLargeNoticeWindow("Unexpected error has occurred:" & vbNewLine & ex.Message, "Warning [CB-303]")
             End If
 
-            ' Still True only when the failure happened before the session was closed above.
-            If bolQBConnection = True Then
-                CloseQBSessionAfterError(objQBSessionManager)
-            End If
+            ' Closes only when the failure happened before the session was closed above.
+            CloseQBSessionAfterError(objQBSessionManager)
         End Try
 
         Return False

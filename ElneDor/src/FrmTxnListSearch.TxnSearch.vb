@@ -50,8 +50,6 @@ Partial Friend Class FrmTxnListSearch
 
         ' This is declared outside the Try so the catch handler can end the session.
         Dim QBSessionManager As QBSessionManager = Nothing
-        ' True while a connection is open but no session has begun on it yet.
-        Dim bolConnectionOnly As Boolean = False
 
         Try
 
@@ -60,15 +58,18 @@ Partial Friend Class FrmTxnListSearch
             ' before results are shown, so no connection is held between clicks.
             QBSessionManager = New QBSessionManagerClass
             QBSessionManager.OpenConnection("", "SourceLink")
-            bolConnectionOnly = True
             ' omDontCare lets the session join the company file in whatever open mode QuickBooks
             ' is already using.
-            QBSessionManager.BeginSession("", ENOpenMode.omDontCare)
+            Try
+                QBSessionManager.BeginSession("", ENOpenMode.omDontCare)
+            Catch
+                QBSessionManager.CloseConnection()
+                Throw
+            End Try
             ' This flag is set only after both OpenConnection and BeginSession have returned. The
             ' catch handler ends the session and closes the connection only while it is True, and
             ' every branch clears it right after closing.
             bolConnectionOpen = True
-            bolConnectionOnly = False
 
             Dim msgSetRequest As IMsgSetRequest
             ' The request set uses country "US" and qbXML version 3.0. The query elements
@@ -964,8 +965,6 @@ Partial Friend Class FrmTxnListSearch
             ' is False, so it is not ended twice.
             If bolConnectionOpen Then
                 QBSessionManager.EndSession()
-                QBSessionManager.CloseConnection()
-            ElseIf bolConnectionOnly Then
                 QBSessionManager.CloseConnection()
             End If
             Cursor = Cursors.Default
