@@ -278,6 +278,16 @@ Public Class SearchConfigViewerTests
         Assert.Equal({"Visa", "Checking"}, Texts(frmViewer.lvw_QBRecord.Items))
         ClickColumn(frmViewer.lvw_QBRecord, 2)
         Assert.Equal({"Checking", "Visa"}, Texts(frmViewer.lvw_QBRecord.Items))
+        ' An account without a balance reads N/A, which sorts before every amount, with no message.
+        Dim xmlCompany As XElement = XElement.Load(CompanyFile())
+        xmlCompany.Descendants("AccountRet").First(Function(x) x.Element("Name").Value = "Checking").Element("Balance").Remove()
+        xmlCompany.Save(CompanyFile())
+        frmViewer.cbx_Filter_IsPaid.Checked = True
+        frmViewer.cbx_Filter_IsPaid.Checked = False
+        frmViewer.btn_Refresh.PerformClick()
+        ClickColumn(frmViewer.lvw_QBRecord, 2)
+        ClickColumn(frmViewer.lvw_QBRecord, 2)
+        Assert.Equal({"Visa", "Checking"}, Texts(frmViewer.lvw_QBRecord.Items))
 
         SelectNode(frmViewer, tvnCompany, "To Be Processed")
         Dim strIn As String = Path.Combine(strCompany, "To Be Processed", "in.txt")

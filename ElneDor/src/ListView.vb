@@ -93,9 +93,10 @@ Public Class ListViewColumnSorter
 #Region " Methods "
 
     ''' <summary>
-    ''' Any failure in a comparison, such as a cast, parse or missing subitem, shows a message
-    ''' box and returns 0. The pair then counts as equal, and the box can appear once per
-    ''' compared pair.
+    ''' A cell that does not parse as its column's type, such as "N/A", sorts before every value.
+    ''' Any other failure in a comparison, such as a cast or missing subitem, shows a message box
+    ''' and returns 0. The pair then counts as equal, and the box can appear once per compared
+    ''' pair.
     ''' </summary>
     Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
         Dim compareResult As Integer
@@ -117,18 +118,17 @@ Public Class ListViewColumnSorter
                 If objColumnTag.GetColumnType(ColumnToSort) = ListViewTagForColumn.enmColumnDataType.AmountValue Then
 
                     ' Substring(1) drops the first character, such as a currency sign, before
-                    ' parsing. With the current culture, "$1,250.00" becomes 1250. An empty
-                    ' cell throws.
-                    compareResult = ObjectCompare.Compare(Double.Parse(listviewX.SubItems(ColumnToSort).Text.Substring(1)), Double.Parse(listviewY.SubItems(ColumnToSort).Text.Substring(1)))
+                    ' parsing. With the current culture, "$1,250.00" becomes 1250.
+                    compareResult = ObjectCompare.Compare(ParseCell(listviewX.SubItems(ColumnToSort).Text, Function(s) Double.Parse(s.Substring(1))), ParseCell(listviewY.SubItems(ColumnToSort).Text, Function(s) Double.Parse(s.Substring(1))))
 
                 ElseIf objColumnTag.GetColumnType(ColumnToSort) = ListViewTagForColumn.enmColumnDataType.DateValue Then
 
                     ' Date.Parse reads the text with the current culture.
-                    compareResult = ObjectCompare.Compare(Date.Parse(listviewX.SubItems(ColumnToSort).Text), Date.Parse(listviewY.SubItems(ColumnToSort).Text))
+                    compareResult = ObjectCompare.Compare(ParseCell(listviewX.SubItems(ColumnToSort).Text, Function(s) Date.Parse(s)), ParseCell(listviewY.SubItems(ColumnToSort).Text, Function(s) Date.Parse(s)))
 
                 ElseIf objColumnTag.GetColumnType(ColumnToSort) = ListViewTagForColumn.enmColumnDataType.IntegerValue Then
 
-                    compareResult = ObjectCompare.Compare(Integer.Parse(listviewX.SubItems(ColumnToSort).Text), Integer.Parse(listviewY.SubItems(ColumnToSort).Text))
+                    compareResult = ObjectCompare.Compare(ParseCell(listviewX.SubItems(ColumnToSort).Text, Function(s) Integer.Parse(s)), ParseCell(listviewY.SubItems(ColumnToSort).Text, Function(s) Integer.Parse(s)))
 
                 ElseIf objColumnTag.GetColumnType(ColumnToSort) = ListViewTagForColumn.enmColumnDataType.StringValue Then
 
@@ -161,6 +161,18 @@ Public Class ListViewColumnSorter
             Compare = 0
         End Try
 
+    End Function
+
+    ''' <summary>
+    ''' The cell's value, or Nothing when the text does not parse. The comparer puts Nothing
+    ''' before every value, so such cells sort together at one end.
+    ''' </summary>
+    Private Function ParseCell(ByVal strText As String, ByVal funParse As Func(Of String, Object)) As Object
+        Try
+            Return funParse(strText)
+        Catch ex As Exception When TypeOf ex Is FormatException OrElse TypeOf ex Is ArgumentOutOfRangeException OrElse TypeOf ex Is OverflowException
+            Return Nothing
+        End Try
     End Function
 
 #End Region
